@@ -57,7 +57,6 @@ Public Class Class_PdfThumb
         Dim Height As Integer = 0
 
         Using GraphS As Graphics = DocumentViewer.CreateGraphics()
-            GraphS = DocumentViewer.CreateGraphics()
             Wid = DocumentViewer.GetPageSize(PageNumber).Width
 
             Dim Hei As Integer = DocumentViewer.GetPageSize(PageNumber).Height

@@ -360,7 +360,7 @@ Public Class frm_CorrecteurDocxEtRtf
     Private Sub TreeList2_MouseDown(sender As Object, e As MouseEventArgs) Handles TreeList2.MouseDown
         Dim tree As TreeList = CType(sender, TreeList)
         Dim info As TreeListHitInfo = tree.CalcHitInfo(e.Location)
-        If (e.Button = MouseButtons.Right AndAlso info.HitInfoType = HitInfoType.RowIndicator) Then
+        If (e.Button = MouseButtons.Right AndAlso info.Node IsNot Nothing) Then
             tree.SetFocusedNode(info.Node)
             PopupMenu1.ShowPopup(Control.MousePosition)
         End If

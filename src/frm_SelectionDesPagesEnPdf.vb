@@ -22,7 +22,12 @@ Public Class frm_SelectionDesPagesEnPdf
     Private ListSupprimer As New List(Of Integer)
 
     ' Valeur stockée d'un ancien zoom (permet de générer l'utilisation du zoom sur les aperçus de pages et de connaitre l'ancienne valeur)
-    Private OldValueZoom As Integer = ZoomTrackBarControl1.Value
+    Private OldValueZoom As Integer
+
+    Public Sub New()
+        InitializeComponent()
+        OldValueZoom = ZoomTrackBarControl1.Value
+    End Sub
 
     ' Le chemin du fichier permettant de connaitre le fichier Word à ouvrir lors d'un remplacement de fichier mal placé
     Private CheminFichier As String
