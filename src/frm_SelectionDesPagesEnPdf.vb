@@ -416,6 +416,7 @@ Public Class frm_SelectionDesPagesEnPdf
             frm_option.check_prefixes.EditValue = Parametres_Import.Lire_Prefixes
             frm_option.check_supp_field.EditValue = Parametres_Import.Supprimer_Field
             frm_option.check_suffixes.EditValue = Parametres_Import.Lire_Suffixes
+            frm_option.check_tableau.EditValue = Parametres_Import.Lire_tableau
             frm_option.texte_chemin_sauvegarde.EditValue = Parametres_Import.Chemin_Sauvegarde
 
             ' Charge les valeurs par défaut dans les combobox

@@ -34,18 +34,17 @@ Namespace DevExpress.XtraRichEdit.API.Layout
 
     Public Class LayoutPage
         Public ReadOnly Property MainContentRange As FixedRange
-        Public ReadOnly Property Index As Integer
         Friend Lines As New List(Of String)
         Friend WidthPt As Single = 595.28F, HeightPt As Single = 841.89F
-        Friend Sub New(index As Integer, start As Integer)
-            Me.Index = index : MainContentRange = New FixedRange(start, 0)
+        Friend Sub New(start As Integer)
+            MainContentRange = New FixedRange(start, 0)
         End Sub
         Friend Sub Close(endPos As Integer)
             _MainContentRange = New FixedRange(MainContentRange.Start, endPos - MainContentRange.Start)
         End Sub
     End Class
 
-    ''' The page layout of a document, computed afresh from the model at each call.
+    ' The page layout of a document, computed afresh from the model at each call.
     Public Class DocumentLayout
         Friend Const LinesPerPage As Integer = 48, CharsPerLine As Integer = 90
         Private ReadOnly doc As Document
@@ -53,16 +52,8 @@ Namespace DevExpress.XtraRichEdit.API.Layout
             doc = document
         End Sub
 
-        Public Function GetPageCount() As Integer
-            Return Pages().Count
-        End Function
-
         Public Function GetPage(pageIndex As Integer) As LayoutPage
-            Return Pages()(pageIndex)
-        End Function
-
-        Friend Function Pages() As List(Of LayoutPage)
-            Return LayoutPages(doc)
+            Return LayoutPages(doc)(pageIndex)
         End Function
 
         ' The rule at the top of this file, on the model's characters (one a position, a paragraph mark as vbCr).
@@ -81,7 +72,7 @@ Namespace DevExpress.XtraRichEdit.API.Layout
             Dim count As Integer            ' the line's characters, as the rule counts them
             Dim newPage = Sub(at As Integer)
                               If pages.Count > 0 Then pages.Last.Close(at)
-                              Dim pg As New LayoutPage(pages.Count, at)
+                              Dim pg As New LayoutPage(at)
                               Dim sd As SectionData = secs.Last(Function(t) t.Item1 <= at).Item2
                               If sd.PageW > 0 AndAlso sd.PageH > 0 Then pg.WidthPt = sd.PageW / 20.0F : pg.HeightPt = sd.PageH / 20.0F
                               pages.Add(pg)
@@ -113,7 +104,7 @@ Namespace DevExpress.XtraRichEdit.API.Layout
 End Namespace
 
 Namespace DevExpress.XtraRichEdit
-    ''' The PDF export of the layout pages.
+    ' The PDF export of the layout pages.
     Friend Module RichEditPdfExport
         Private Const FontSize As Integer = 10, Leading As Single = 14, Margin As Single = 56
 

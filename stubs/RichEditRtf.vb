@@ -44,11 +44,6 @@ Namespace DevExpress.XtraRichEdit.Internal
         Public ListLevel As Integer             ' \ilvl
         Public InTable, CellEnd, RowEnd, PageBreakBefore As Boolean
         Public RowCells As Integer              ' written only: the number of cells of the row this paragraph starts
-        Public ReadOnly Property Text As String
-            Get
-                Return String.Concat(Runs.Where(Function(r) r.Kind = RtfRunKind.Text AndAlso Not r.IsFieldCode).Select(Function(r) r.Text))
-            End Get
-        End Property
     End Class
 
     Friend Class RtfListLevel
@@ -84,11 +79,6 @@ Namespace DevExpress.XtraRichEdit.Internal
         Public ListOverrides As New Dictionary(Of Integer, Integer)    ' \ls -> \listid
         Public Styles As New Dictionary(Of Integer, RtfStyle)      ' by \s or \cs number (char styles + 10000)
         Public DefaultFont As String
-        Public ReadOnly Property Paragraphs As IEnumerable(Of RtfParagraph)
-            Get
-                Return Sections.SelectMany(Function(s) s.Paragraphs)
-            End Get
-        End Property
     End Class
 
     Friend Class RtfReader
@@ -236,7 +226,7 @@ Namespace DevExpress.XtraRichEdit.Internal
                     Case "*"c
                         pendingStar = True
                     Case vbCr, vbLf
-                        EndParagraph()
+                        If st.D = Dest.Body OrElse st.D = Dest.Header OrElse st.D = Dest.Footer Then EndParagraph()
                     Case Else
                         AddChar(c)
                 End Select
@@ -285,9 +275,8 @@ Namespace DevExpress.XtraRichEdit.Internal
                     target = lst : para = New RtfParagraph
                     st.D = If(isHeader, Dest.Header, Dest.Footer) : Return
                 Case "fldinst"
-                    If fieldDepth.Count > 0 Then
-                        AddRun(RtfRunKind.FieldStart, "") : st.D = Dest.FieldInst
-                    End If
+                    If fieldDepth.Count > 0 Then AddRun(RtfRunKind.FieldStart, "")
+                    st.D = If(fieldDepth.Count > 0, Dest.FieldInst, Dest.Skip)
                     Return
                 Case "fldrslt"
                     If fieldDepth.Count > 0 Then AddRun(RtfRunKind.FieldSeparator, "")

@@ -256,10 +256,8 @@ Namespace DevExpress.XtraGrid.Views.Base
         Protected MustOverride Function RowAt(pt As Point) As Integer
 
         Friend Overridable Sub OnMouseDownCore(e As MouseEventArgs)
-            If e.Button = MouseButtons.Left Then
-                Dim r As Integer = RowAt(e.Location)
-                If r >= 0 Then FocusedRowHandle = r
-            End If
+            Dim r As Integer = RowAt(e.Location)
+            If r >= 0 AndAlso (e.Button = MouseButtons.Left OrElse e.Button = MouseButtons.Right) Then FocusedRowHandle = r
             RaiseEvent MouseDown(Me, e)
         End Sub
 

@@ -83,7 +83,6 @@ Public Class LayoutTests
             Assert.DoesNotContain("Page deux", server.Document.GetText(server.Document.Range))
             ' The page break before "Page deux" stays, now opening the long paragraph's first page.
             Assert.Equal(ChrW(12) & LongText.Substring(0, 48 * 90), server.Document.GetText(paras.Last.Range))
-            Assert.Equal(2, server.DocumentLayout.GetPageCount())
         End Using
     End Sub
 

@@ -202,7 +202,9 @@ Public Class OptionsTests
     ' The check boxes and the save folder show the values read at start, and Valider stores the changes.
     <Fact>
     Public Sub CasesEtDossier_Valider_LusAuDemarrageSuivant()
+        Call New Registre.Registre(True).Ecrire(Cle & "\Lire_tableau", "Parametres", "True")
         Using f = Options(Sub(o)
+                              Assert.True(CType(M(o, "check_tableau"), CheckBox).Checked)
                               Assert.True(CType(M(o, "check_prefixes"), CheckBox).Checked)
                               Assert.True(CType(M(o, "check_supp_field"), CheckBox).Checked)
                               Assert.False(CType(M(o, "check_casse"), CheckBox).Checked)
@@ -217,6 +219,7 @@ Public Class OptionsTests
             Assert.Equal("/tmp/sauvegardes", f.Parametres_Import.Chemin_Sauvegarde)
         End Using
         Dim lu = AuDemarrage()
+        Assert.True(lu.Lire_tableau)
         Assert.True(lu.Lire_casse)
         Assert.True(lu.Lire_Suffixes)
         Assert.False(lu.Lire_Prefixes)

@@ -113,7 +113,7 @@ Public Class SelectionTests
                                    If fen.Text <> titre Then Continue For
                                    t.Stop()
                                    Dim tous As List(Of Control) = Enfants(fen)
-                                   If fichier IsNot Nothing Then tous.OfType(Of ComboBox).First().Text = fichier
+                                   If fichier IsNot Nothing Then tous.OfType(Of ComboBox).First(Function(c) c.GetType() Is GetType(ComboBox) AndAlso c.DropDownStyle = ComboBoxStyle.DropDown).Text = fichier
                                    tous.OfType(Of Button).First(Function(b) b.Text.Replace("&", "") = texteBouton).PerformClick()
                                    Return
                                Next
