@@ -23,22 +23,22 @@ Namespace DevExpress.Pdf
 End Namespace
 
 Namespace DevExpress.Pdf.Native
-    Public Class PdfRef
+    Friend Class PdfRef
         Public Num As Integer
     End Class
 
-    Public Class PdfName
+    Friend Class PdfName
         Public Value As String
         Public Overrides Function ToString() As String
             Return Value
         End Function
     End Class
 
-    Public Class PdfOperator
+    Friend Class PdfOperator
         Public Value As String
     End Class
 
-    Public Class PdfStream
+    Friend Class PdfStream
         Public Dict As Dictionary(Of String, Object)
         Public Data As Byte()
     End Class

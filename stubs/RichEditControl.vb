@@ -44,7 +44,6 @@ Namespace DevExpress.XtraRichEdit
     End Class
 
     Public Class RichEditControlOptions
-        Friend Event Changed()
         Public ReadOnly Property Bookmarks As New BookmarkOptions
         Public ReadOnly Property DocumentCapabilities As New DocumentCapabilitiesOptions
     End Class

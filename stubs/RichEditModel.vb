@@ -2,6 +2,9 @@
 '
 ' Internal model (Friend; RichEditRtf.vb and RichEditLayout.vb code against it):
 ' - SubDocument (the body, a header, a footer) holds Chars As List(Of Ch): one element per document position.
+'   Edit Chars in the middle only through InsertRaw/DeleteRaw (readers may append at the end). Ch.Idx/PIdx are
+'   renumbered lazily: call MarkList() (all marks, indexed) or EnsureIndexed(mark) first; MarkAt(pos) finds the
+'   mark ending the paragraph that holds pos; ParaStart(i) is where paragraph i begins.
 '   Ch.C: a text character, ChrW(9) tab, ChrW(11) line break, ChrW(12) page break, ChrW(13) a paragraph mark
 '   (Ch.IsMark), ChrW(&HFFFC) a picture (Ch.Img As ImageData). Ch.F As CharFmt is the direct character
 '   formatting (shared by many chars: clone before changing). A mark holds Ch.P As ParaFmt: style id, numbering
@@ -11,7 +14,11 @@
 ' - Document (the body) adds LastSect (the final section), Styles (StyleDef, by id), AbsNums/Nums (numbering),
 '   DefaultChar, Comments. A section's Headers/Footers map "default"/"first"/"even" to SubDocuments.
 ' - Fields (result range), Bookmarks and Comments hold DocumentRange objects; positions handed out are tracked
-'   and follow InsertRaw/DeleteRaw. SubDocument.ListText(mark) gives the list number as a word processor shows it.
+'   and follow InsertRaw/DeleteRaw. SubDocument.ListText(mark) gives the list number as a word processor shows it:
+'   one counter set per abstract list (shared by its w:num), a startOverride restarts the list at that num's
+'   first paragraph, a level restarts after any higher one (or as lvlRestart says), a higher level not started
+'   yet shows its start value (as LibreOffice does), isLgl shows the higher levels in decimal.
+' - RichEditDocx.vb reads and writes .docx; RichEditControl.vb/RichEditView.vb are the control and its view.
 ' - Builders for readers: sd.Append(ch), New Ch(c, fmt), sd.AppendMark(ParaFmt, CharFmt), doc.Clear().
 ' - Hooks: Document.ReadRtf(rtf) (Partial, in RichEditRtf.vb) fills the model from RTF text;
 '   SubDocument.WriteRtf(range, ByRef rtf) (Partial, in RichEditRtf.vb) gives GetRtfText.
@@ -357,6 +364,9 @@ Namespace DevExpress.XtraRichEdit.API.Native
                 Dim startAt As Integer = lv.Start
                 If num.StartOverride.ContainsKey(lvl) AndAlso c(lvl) = -1 Then startAt = num.StartOverride(lvl)
                 c(lvl) = If(c(lvl) = -1, startAt, c(lvl) + 1)
+                For k As Integer = 0 To lvl - 1   ' a higher level not started yet shows (and keeps) its start value
+                    If c(k) = -1 Then c(k) = If(num.StartOverride.ContainsKey(k), num.StartOverride(k), If(levels(k) Is Nothing, 1, levels(k).Start))
+                Next
                 For k As Integer = lvl + 1 To 8
                     Dim r As Integer = If(levels(k) Is Nothing, -1, levels(k).Restart)
                     If r <> 0 AndAlso (r < 0 OrElse lvl < r) Then c(k) = -1
@@ -366,8 +376,7 @@ Namespace DevExpress.XtraRichEdit.API.Native
                 For k As Integer = 0 To 8
                     If Not txt.Contains("%" & (k + 1)) Then Continue For
                     Dim lk As NumLevel = If(levels(k), New NumLevel)
-                    Dim v As Integer = If(c(k) = -1, lk.Start - 1, c(k))
-                    If num.StartOverride.ContainsKey(k) AndAlso c(k) = -1 Then v = num.StartOverride(k) - 1
+                    Dim v As Integer = If(c(k) = -1, lk.Start, c(k))
                     txt = txt.Replace("%" & (k + 1), FormatNumber(v, If(lv.IsLgl AndAlso k < lvl, "decimal", lk.Fmt)))
                 Next
                 Select Case lv.Suff
@@ -509,20 +518,12 @@ Namespace DevExpress.XtraRichEdit.API.Native
         Public Sub EndUpdateCharacters(properties As CharacterProperties)
             properties.Apply()
         End Sub
-        Public Function BeginUpdateCharacters(start As Integer, length As Integer) As CharacterProperties
-            Return BeginUpdateCharacters(CreateRange(start, length))
-        End Function
 
         Public Function BeginUpdateParagraphs(range As DocumentRange) As ParagraphProperties
             Return New ParagraphProperties(Me, range)
         End Function
         Public Sub EndUpdateParagraphs(properties As ParagraphProperties)
             properties.Apply()
-        End Sub
-
-        Public Sub BeginUpdate()
-        End Sub
-        Public Sub EndUpdate()
         End Sub
 
         Partial Private Sub WriteRtf(range As DocumentRange, ByRef rtf As String)
@@ -770,9 +771,6 @@ Namespace DevExpress.XtraRichEdit.API.Native
         End Function
         Public Sub EndUpdateDocument(document As SubDocument)
         End Sub
-        Public Function Contains(position As DocumentPosition) As Boolean
-            Return position.Pos >= S.Pos AndAlso position.Pos <= E.Pos
-        End Function
     End Class
 
     Public Class Paragraph
@@ -799,18 +797,6 @@ Namespace DevExpress.XtraRichEdit.API.Native
                 Dim lvl As Integer
                 Dim n As Integer = Doc.EffectiveNum(Mark.P, lvl)
                 Return If(n > 0, n, -1)
-            End Get
-        End Property
-        Public ReadOnly Property ListLevel As Integer
-            Get
-                Dim lvl As Integer
-                Doc.EffectiveNum(Mark.P, lvl)
-                Return lvl
-            End Get
-        End Property
-        Public ReadOnly Property IsInList As Boolean
-            Get
-                Return ListIndex > 0
             End Get
         End Property
     End Class
@@ -885,11 +871,6 @@ Namespace DevExpress.XtraRichEdit.API.Native
                 Return ResultRange
             End Get
         End Property
-        Public ReadOnly Property ResultRangeValue As DocumentRange
-            Get
-                Return ResultRange
-            End Get
-        End Property
     End Class
 
     Public Class FieldCollection
@@ -911,11 +892,6 @@ Namespace DevExpress.XtraRichEdit.API.Native
         Public ReadOnly Property Last As Field
             Get
                 Return l.LastOrDefault()
-            End Get
-        End Property
-        Public ReadOnly Property First As Field
-            Get
-                Return l.FirstOrDefault()
             End Get
         End Property
         Public Function GetEnumerator() As IEnumerator(Of Field) Implements IEnumerable(Of Field).GetEnumerator
@@ -966,11 +942,6 @@ Namespace DevExpress.XtraRichEdit.API.Native
         Default Public ReadOnly Property Item(index As Integer) As Bookmark
             Get
                 Return Items(index)
-            End Get
-        End Property
-        Default Public ReadOnly Property Item(name As String) As Bookmark
-            Get
-                Return Items.FirstOrDefault(Function(b) b.Name = name)
             End Get
         End Property
         Public Function GetEnumerator() As IEnumerator(Of Bookmark) Implements IEnumerable(Of Bookmark).GetEnumerator
@@ -1239,11 +1210,6 @@ Namespace DevExpress.XtraRichEdit.API.Native
         Public Sub EndUpdateFooter(document As SubDocument)
             Doc.Touch()
         End Sub
-        Public ReadOnly Property HasHeader As Boolean
-            Get
-                Return Data.Headers.Count > 0
-            End Get
-        End Property
     End Class
 
     Public Class SectionCollection
@@ -1273,7 +1239,6 @@ End Namespace
 Namespace DevExpress.XtraRichEdit.API.Native.Implementation
     Public Class TextFragmentOptions
         Public Property PreserveOriginalNumbering As Boolean
-        Public Property AllowExtendingDocumentRange As Boolean
     End Class
 
     Public Class NativeTable

@@ -39,6 +39,13 @@ Namespace DevExpress.XtraEditors
     Public Class XtraForm
         Inherits Form
         Public ReadOnly Property IconOptions As New FormIconOptions(Me)
+        ' A child's Disposed handler may dispose the form again while it is being disposed, or dispose a
+        ' dialog from inside its modal loop, which Mono's loop does not survive: that dialog is disposed
+        ' by its owner once the loop has ended.
+        Protected Overrides Sub Dispose(disposing As Boolean)
+            If Me.Disposing OrElse (disposing AndAlso Modal AndAlso Visible) Then Return
+            MyBase.Dispose(disposing)
+        End Sub
     End Class
 
     Public Class FormIconOptions
@@ -302,6 +309,8 @@ Namespace DevExpress.XtraEditors
             Maximum = 10
             TickStyle = TickStyle.None
             AutoSize = False
+            ' Mono's TrackBar raises ValueChanged without calling OnValueChanged.
+            AddHandler ValueChanged, Sub() RaiseEvent EditValueChanged(Me, EventArgs.Empty)
         End Sub
         Public Property EditValue As Object
             Get
@@ -311,10 +320,6 @@ Namespace DevExpress.XtraEditors
                 Me.Value = CInt(value)
             End Set
         End Property
-        Protected Overrides Sub OnValueChanged(e As EventArgs)
-            MyBase.OnValueChanged(e)
-            RaiseEvent EditValueChanged(Me, EventArgs.Empty)
-        End Sub
     End Class
 
 End Namespace

@@ -15,8 +15,7 @@ Namespace DevExpress.XtraGrid
         Inherits Control
         Implements ISupportInitialize
 
-        Public Const InvalidRowHandle As Integer = Integer.MinValue
-        Private _dataSource As Object, _dataMember As String = "", _bound As IBindingList, _mainView As BaseView
+        Private _dataSource As Object, _bound As IBindingList, _mainView As BaseView
         Friend ReadOnly VScroll As New VScrollBar With {.Dock = DockStyle.Right, .Visible = False}
         Public ReadOnly Property ViewCollection As New List(Of BaseView)
         Public Property MenuManager As Object
@@ -50,19 +49,9 @@ Namespace DevExpress.XtraGrid
             End Set
         End Property
 
-        Public Property DataMember As String
-            Get
-                Return _dataMember
-            End Get
-            Set(value As String)
-                _dataMember = value
-                Rebind()
-            End Set
-        End Property
-
         Private Sub Rebind()
             If _bound IsNot Nothing Then RemoveHandler _bound.ListChanged, AddressOf OnListChanged
-            _bound = TryCast(If(_dataSource Is Nothing, Nothing, ListBindingHelper.GetList(_dataSource, _dataMember)), IBindingList)
+            _bound = TryCast(If(_dataSource Is Nothing, Nothing, ListBindingHelper.GetList(_dataSource)), IBindingList)
             If _bound IsNot Nothing Then AddHandler _bound.ListChanged, AddressOf OnListChanged
             DataChanged()
         End Sub
@@ -77,11 +66,11 @@ Namespace DevExpress.XtraGrid
             Invalidate()
         End Sub
 
-        ' The rows the views show: the list behind DataSource/DataMember, read live.
+        ' The rows the views show: the list behind DataSource, read live.
         Friend ReadOnly Property Rows As IList
             Get
                 If _dataSource Is Nothing Then Return New Object() {}
-                Return TryCast(ListBindingHelper.GetList(_dataSource, _dataMember), IList)
+                Return TryCast(ListBindingHelper.GetList(_dataSource), IList)
             End Get
         End Property
 
@@ -134,6 +123,7 @@ Namespace DevExpress.XtraGrid
         Protected Overrides Sub OnPaint(e As PaintEventArgs)
             MyBase.OnPaint(e)
             If _mainView IsNot Nothing Then _mainView.Draw(e.Graphics)
+            e.Graphics.DrawRectangle(Pens.DarkGray, 0, 0, Width - 1, Height - 1)
         End Sub
 
         Protected Overrides Sub OnMouseDown(e As MouseEventArgs)
@@ -275,9 +265,6 @@ End Namespace
 Namespace DevExpress.XtraGrid.Views.Grid
     Public Enum DrawFocusRectStyle
         None
-        CellFocus
-        RowFocus
-        RowFullFocus
     End Enum
 
     Public Class GridOptionsBehavior
@@ -290,7 +277,8 @@ Namespace DevExpress.XtraGrid.Views.Grid
         Public Property ShowIndicator As Boolean = True
     End Class
 
-    ' One line a row holding the visible columns' values side by side; the focused row is highlighted.
+    ' One line a row holding the visible columns' values side by side, the focused row highlighted (no column
+    ' headers, group panel or indicator: every form hides them).
     Public Class GridView
         Inherits Base.BaseView
         Public Property FocusRectStyle As DrawFocusRectStyle
@@ -303,23 +291,17 @@ Namespace DevExpress.XtraGrid.Views.Grid
             End Get
         End Property
 
-        Private ReadOnly Property Top As Integer
-            Get
-                Return If(OptionsView.ShowColumnHeaders, RowHeight, 0)
-            End Get
-        End Property
-
         Friend Overrides Function ContentHeight(width As Integer) As Integer
-            Return Top + DataRowCount * RowHeight
+            Return DataRowCount * RowHeight
         End Function
 
         Friend Overrides Function RowBounds(rowHandle As Integer) As Rectangle
-            Return New Rectangle(0, Top + rowHandle * RowHeight, GridControl.ContentWidth, RowHeight)
+            Return New Rectangle(0, rowHandle * RowHeight, GridControl.ContentWidth, RowHeight)
         End Function
 
         Protected Overrides Function RowAt(pt As Point) As Integer
-            Dim y As Integer = pt.Y + GridControl.ScrollOffset - Top
-            If y < 0 OrElse pt.Y < Top Then Return NoRow
+            Dim y As Integer = pt.Y + GridControl.ScrollOffset
+            If y < 0 Then Return NoRow
             Dim r As Integer = y \ RowHeight
             Return If(r < DataRowCount, r, NoRow)
         End Function
@@ -332,7 +314,7 @@ Namespace DevExpress.XtraGrid.Views.Grid
             For i As Integer = 0 To DataRowCount - 1
                 Dim r As Rectangle = RowBounds(i)
                 r.Offset(0, -off)
-                If r.Bottom < Top OrElse r.Top > GridControl.ClientSize.Height Then Continue For
+                If r.Bottom < 0 OrElse r.Top > GridControl.ClientSize.Height Then Continue For
                 Dim sel As Boolean = i = FocusedRowHandle
                 If sel Then g.FillRectangle(SystemBrushes.Highlight, r)
                 For c As Integer = 0 To cols.Count - 1
@@ -341,12 +323,6 @@ Namespace DevExpress.XtraGrid.Views.Grid
                 Next
                 g.DrawLine(Pens.Gainsboro, r.Left, r.Bottom - 1, r.Right, r.Bottom - 1)
             Next
-            If OptionsView.ShowColumnHeaders Then
-                g.FillRectangle(SystemBrushes.Control, 0, 0, GridControl.ContentWidth, Top)
-                For c As Integer = 0 To cols.Count - 1
-                    TextRenderer.DrawText(g, cols(c).Caption, font, New Rectangle(c * w + 3, 0, w - 6, Top), Color.Black, TextFormatFlags.VerticalCenter)
-                Next
-            End If
         End Sub
     End Class
 End Namespace
@@ -554,7 +530,7 @@ Namespace DevExpress.XtraGrid.Views.Tile
                 Dim value As Object = If(el.Column Is Nothing, el.Text, GetRowCellValue(item.RowHandle, el.Column))
                 Dim img As Image = TryCast(value, Image)
                 If img IsNot Nothing Then
-                    DrawImage(g, img, band, el.ImageOptions.ImageScaleMode)
+                    DrawImage(g, img, band)
                 ElseIf value IsNot Nothing Then
                     TextRenderer.DrawText(g, value.ToString(), GridControl.Font, band, If(plain, Color.White, Color.Black), TextFormatFlags.HorizontalCenter Or TextFormatFlags.VerticalCenter)
                 End If
@@ -564,15 +540,13 @@ Namespace DevExpress.XtraGrid.Views.Tile
             End If
         End Sub
 
-        ' ZoomOutside fills the band (cropping), any other mode fits the image inside it; centred either way.
-        Private Shared Sub DrawImage(g As Graphics, img As Image, band As Rectangle, mode As DevExpress.XtraEditors.TileItemImageScaleMode)
-            Dim sx As Double = band.Width / img.Width, sy As Double = band.Height / img.Height
-            Dim s As Double = If(mode = DevExpress.XtraEditors.TileItemImageScaleMode.ZoomOutside, Math.Max(sx, sy), Math.Min(sx, sy))
+        ' The image is drawn whole, zoomed to fit and centred, whatever the scale mode: DevExpress's ZoomOutside
+        ' would crop a portrait page's top and bottom in the near-square band, hiding its first lines.
+        Private Shared Sub DrawImage(g As Graphics, img As Image, band As Rectangle)
+            Dim s As Double = Math.Min(band.Width / img.Width, band.Height / img.Height)
             Dim w As Integer = CInt(img.Width * s), h As Integer = CInt(img.Height * s)
-            Dim clip As Region = g.Clip
-            g.SetClip(band)
             g.DrawImage(img, band.X + (band.Width - w) \ 2, band.Y + (band.Height - h) \ 2, w, h)
-            g.Clip = clip
+            g.DrawRectangle(Pens.Silver, band.X + (band.Width - w) \ 2, band.Y + (band.Height - h) \ 2, w - 1, h - 1)
         End Sub
     End Class
 End Namespace

@@ -5,7 +5,6 @@ Imports DevExpress.Utils
 Imports DevExpress.XtraEditors.Repository
 Imports DevExpress.XtraTreeList.Columns
 Imports DevExpress.XtraTreeList.Nodes
-Imports DevExpress.XtraTreeList.Nodes.Operations
 
 Namespace DevExpress.XtraTreeList
 
@@ -65,8 +64,6 @@ Namespace DevExpress.XtraTreeList
     Public Class PopupMenuShowingEventArgs
         Inherits EventArgs
         Public Property Allow As Boolean = True
-        Public Property Point As Point
-        Public Property HitInfo As TreeListHitInfo
     End Class
 
     Public Class CustomDrawNodeCellEventArgs
@@ -74,8 +71,6 @@ Namespace DevExpress.XtraTreeList
         Public Property Node As TreeListNode
         Public Property Column As TreeListColumn
         Public Property Appearance As AppearanceObject
-        Public Property Bounds As Rectangle
-        Public Property CellText As String
     End Class
 
     Public Class GetCustomNodeCellEditEventArgs
@@ -105,9 +100,6 @@ Namespace DevExpress.XtraTreeList
                 op(n)
             Next
         End Sub
-        Public Sub DoOperation(op As TreeListOperation)
-            DoOperation(AddressOf op.Execute)
-        End Sub
     End Class
 
     ''' <summary>A drawn tree list: a header row, then one row per visible node; the first visible column holds
@@ -116,7 +108,7 @@ Namespace DevExpress.XtraTreeList
         Inherits Control
         Implements ISupportInitialize
 
-        Public ReadOnly Property Columns As New TreeListColumnCollection(Me)
+        Public ReadOnly Property Columns As New TreeListColumnCollection
         Public ReadOnly Property RepositoryItems As New List(Of RepositoryItem)
         Public ReadOnly Property OptionsCustomization As New TreeListOptionsCustomization
         Public ReadOnly Property OptionsSelection As New TreeListOptionsSelection
@@ -440,8 +432,7 @@ Namespace DevExpress.XtraTreeList
                 Dim ap As New AppearanceObject With {.BackColor = If(focused, SystemColors.Highlight, BackColor),
                                                      .ForeColor = If(focused, SystemColors.HighlightText, ForeColor)}
                 Dim value = FieldValue(node.Row, c.FieldName)
-                Dim args As New CustomDrawNodeCellEventArgs With {.Node = node, .Column = c, .Appearance = ap, .Bounds = r,
-                                                                  .CellText = If(value Is Nothing, "", value.ToString())}
+                Dim args As New CustomDrawNodeCellEventArgs With {.Node = node, .Column = c, .Appearance = ap}
                 RaiseEvent CustomDrawNodeCell(Me, args)
                 Using b As New SolidBrush(If(Enabled, ap.BackColor, SystemColors.Control))
                     g.FillRectangle(b, r)
@@ -470,7 +461,7 @@ Namespace DevExpress.XtraTreeList
                         TextRenderer.DrawText(g, "!", Font, btn, Color.Red, TextFormatFlags.HorizontalCenter Or TextFormatFlags.VerticalCenter)
                     End If
                 Else
-                    TextRenderer.DrawText(g, args.CellText, Font, content, If(Enabled, ap.ForeColor, SystemColors.GrayText),
+                    TextRenderer.DrawText(g, If(value Is Nothing, "", value.ToString()), Font, content, If(Enabled, ap.ForeColor, SystemColors.GrayText),
                                           TextFormatFlags.VerticalCenter Or TextFormatFlags.EndEllipsis Or TextFormatFlags.NoPrefix)
                 End If
                 If OptionsView.ShowVertLines Then g.DrawLine(Pens.LightGray, r.Right - 1, r.Y, r.Right - 1, r.Bottom - 1)
@@ -515,9 +506,28 @@ Namespace DevExpress.XtraTreeList
         Protected Overrides Sub OnMouseUp(e As MouseEventArgs)
             MyBase.OnMouseUp(e)
             If e.Button <> MouseButtons.Right Then Return
-            Dim args As New PopupMenuShowingEventArgs With {.Point = e.Location, .HitInfo = CalcHitInfo(e.Location)}
+            Dim args As New PopupMenuShowingEventArgs
             RaiseEvent PopupMenuShowing(Me, args)
             If args.Allow Then builtInMenu.Show(Me, e.Location)
+        End Sub
+
+        Protected Overrides Function IsInputKey(keyData As Keys) As Boolean
+            Return {Keys.Up, Keys.Down, Keys.Left, Keys.Right}.Contains(keyData) OrElse MyBase.IsInputKey(keyData)
+        End Function
+
+        ''' <summary>Up and Down move the focus over the shown rows, Left collapses, Right expands.</summary>
+        Protected Overrides Sub OnKeyDown(e As KeyEventArgs)
+            MyBase.OnKeyDown(e)
+            Dim n = FocusedNode
+            If n Is Nothing Then Return
+            Dim vis = VisibleNodes()
+            Dim i = vis.IndexOf(n)
+            Select Case e.KeyCode
+                Case Keys.Up : If i > 0 Then FocusedNode = vis(i - 1)
+                Case Keys.Down : If i < vis.Count - 1 Then FocusedNode = vis(i + 1)
+                Case Keys.Left : n.Collapse()
+                Case Keys.Right : n.Expand()
+            End Select
         End Sub
 
         Protected Overrides Sub OnMouseWheel(e As MouseEventArgs)
@@ -563,22 +573,10 @@ Namespace DevExpress.XtraTreeList.Columns
         Public ReadOnly Property OptionsColumn As New OptionsColumn
         Public ReadOnly Property OptionsFilter As New OptionsColumnFilter
         Public ReadOnly Property AppearanceHeader As New AppearanceObject
-        Public Property TreeList As TreeList
     End Class
 
     Public Class TreeListColumnCollection
         Inherits List(Of TreeListColumn)
-        Private ReadOnly tree As TreeList
-        Friend Sub New(t As TreeList)
-            tree = t
-        End Sub
-        Public Overloads Sub AddRange(cols As TreeListColumn())
-            For Each c In cols
-                c.TreeList = tree
-            Next
-            MyBase.AddRange(cols)
-            tree.Invalidate()
-        End Sub
     End Class
 
 End Namespace
@@ -614,9 +612,6 @@ Namespace DevExpress.XtraTreeList.Nodes
             Expanded = False
             TreeList.Changed()
         End Sub
-        Public Function GetValue(column As Object) As Object
-            Return TreeList.FieldValue(Row, If(TypeOf column Is Columns.TreeListColumn, column.FieldName, CStr(column)))
-        End Function
     End Class
 
     Public Class TreeListNodes

@@ -86,7 +86,9 @@ Public Class CorrectionTests
             Dim frm As New frm_CorrecteurDocxEtRtf
             Dim e As New Ecran With {.frm = frm, .boites = boites}
             e.rich = e.C("RichEditControl1") : e.panel = e.C("Usr_GestionnaireProbleme1") : e.tree = e.C("TreeList2")
-            e.rich.LoadDocument(CreerDocx(If(texte, Lignes)), DevExpress.XtraRichEdit.DocumentFormat.OpenXml)
+            Dim chemin = CreerDocx(If(texte, Lignes))
+            e.rich.LoadDocument(chemin, DevExpress.XtraRichEdit.DocumentFormat.OpenXml)
+            File.Delete(chemin)
             e.doc = New Class_Document(e.rich.Document, frm.ListErreurs, frm.ListParagraphe)
             e.doc.Regex_Import = New Class_Regex(params)
             e.doc.LireErreur(New DevExpress.XtraEditors.ProgressBarControl)
@@ -213,6 +215,12 @@ Public Class CorrectionTests
                    Assert.DoesNotContain(e.frm.ListCorpusPourHierarchie, Function(c) c.CorpsEntier = "2 Maçonnerie")
                    Assert.Equal("Article précédent : 1.4 Remblais", e.C("TextTitrePre").Text)
                    Assert.Equal(e.Par(10).ParagrapheRange.End.ToInt, e.Caret())
+                   ' Ignorer on an ambiguity with a child promotes the child (bookmarked in its place).
+                   e.Clic("Btn_Ignorer")
+                   Assert.Equal(T.Ignorer, e.Par(10).Type)
+                   Assert.Equal("1/0/1/1", e.Compte())
+                   Assert.Equal(12, e.doc.List(0).ParagrapheIndex)
+                   Assert.Equal("2.2 Enduits", e.C("Txt_Localisation").Text)
 
                    ' Recommencer asks first; No keeps the corrections, Yes reads the document again.
                    e.boites.Reponse = DialogResult.No
@@ -276,18 +284,21 @@ Public Class CorrectionTests
     End Sub
 
     <Fact>
-    Public Sub Explore()
-        Dim sb As New System.Text.StringBuilder
+    Public Sub Terminer_SansAmbiguite_ConstruitSansQuestion_AvecPrefixeEtSuffixe()
         Dim titres As BindingList(Of Class_Article) = Nothing
-        Dim r = Ouvrir(Sub(e)
-                           sb.AppendLine(e.Compte() & " " & String.Join(",", e.doc.ListParagraphe.Select(Function(p) p.ParagrapheIndex & ":" & p.Type.ToString())))
-                           sb.AppendLine(e.C("Btn_Ignorer").Visible & " " & e.C("Btn_suivant").Visible & " " & e.C("Btn_Terminer").Enabled)
-                           e.Clic("Btn_Terminer") : sb.AppendLine("terminer " & e.panel.IsDisposed & " " & String.Join(";;", e.boites.Vus))
-                       End Sub, titres, {"Lot 2 Gros oeuvre", "Béton armé.", "2.1 Fondations", "Semelles.", "2.1A Fondations complémentaires", "Longrines.", "2.2 Murs"})
-        sb.AppendLine("result " & r.ToString())
-        For Each a In titres
-            sb.AppendLine($"ART {a.ID} pere={a.Pere} {a.EnTete}|{a.Corps}|pre={a.Id_Prefixe}|suf={a.Id_Suffixe}|maj={a.Mise_A_Jour}|D={If(a.Description Is Nothing, "", a.Description.Desciption)}")
-        Next
-        File.WriteAllText("/tmp/treecheck/explore.txt", sb.ToString())
+        Dim resultat = Ouvrir(Sub(e)
+                                  Assert.Equal(0, e.doc.List.Count)
+                                  Assert.False(e.C("Btn_Ignorer").Visible)
+                                  Assert.False(e.C("Txt_NbErreurs").Visible)
+                                  e.Clic("Btn_Terminer")
+                                  Assert.True(e.panel.IsDisposed)
+                                  Assert.Empty(e.boites.Vus)
+                              End Sub, titres, {"Lot 2 Gros oeuvre", "Béton armé.", "2.1 Fondations", "Semelles.", "2.1A Fondations complémentaires", "Longrines.", "2.2 Murs"})
+        Assert.Equal(DialogResult.OK, resultat)
+        Assert.Equal({"2| Gros oeuvre", "2.1| Fondations", "2.1A| Fondations complémentaires", "2.2| Murs"}, titres.Select(Function(a) a.EnTete & "|" & a.Corps).ToArray())
+        Assert.Equal({5, 0, 0, 0}, titres.Select(Function(a) a.Id_Prefixe).ToArray())
+        Assert.Equal({0, 0, 2, 0}, titres.Select(Function(a) a.Id_Suffixe).ToArray())
+        Assert.Equal({titres(0).ID, titres(0).ID, titres(0).ID}, titres.Skip(1).Select(Function(a) a.Pere).ToArray())
+        Assert.Contains("Longrines.", titres(2).Description.Desciption)
     End Sub
 End Class

@@ -1,4 +1,5 @@
 Imports DocumentFormat.OpenXml.Packaging
+Imports W = DocumentFormat.OpenXml.Wordprocessing
 Imports DevExpress.XtraRichEdit
 Imports DevExpress.XtraRichEdit.API.Native
 Imports Opt = DevExpress.XtraRichEdit.API.Native.Implementation.TextFragmentOptions
@@ -92,9 +93,10 @@ Public Class DocumentTests
             Para("Portée", "Heading2") &
             "<w:tbl><w:tblPr><w:tblW w:w=""0"" w:type=""auto""/></w:tblPr><w:tblGrid><w:gridCol w:w=""4000""/><w:gridCol w:w=""4000""/></w:tblGrid>" &
             "<w:tr><w:tc>" & Para("2.5 cellule") & "</w:tc><w:tc>" & Para("B") & "</w:tc></w:tr><w:tr><w:tc>" & Para("C") & "</w:tc><w:tc>" & Para("D") & "</w:tc></w:tr></w:tbl>" &
-            Para("Voir page ", Nothing, "<w:fldSimple w:instr="" PAGE ""><w:r><w:t>7</w:t></w:r></w:fldSimple>") &
+            "<w:p><w:pPr><w:sectPr><w:pgSz w:w=""16838"" w:h=""11906"" w:orient=""landscape""/></w:sectPr></w:pPr><w:r><w:t xml:space=""preserve"">Voir page </w:t></w:r>" &
+            "<w:fldSimple w:instr="" PAGE ""><w:r><w:t>7</w:t></w:r></w:fldSimple></w:p>" &
             Para("1.3 Fondations") & Para("1.3 Fondations") & Para("1.5 Murs") & Para("1.6 Toiture") & Para("3.1 Sols") &
-            Para("Gros oeuvre", "Heading1") & Para("Fin du descriptif.")
+            Para("Gros oeuvre", "Heading1") & "<w:p><w:r><w:t xml:space=""preserve"">Fin du </w:t></w:r><w:r><w:rPr><w:b/><w:i/><w:color w:val=""FF0000""/></w:rPr><w:t>descriptif</w:t></w:r></w:p>"
         Return CreerDocx(body, "Projet", "Remarque", True)
     End Function
 
@@ -198,8 +200,8 @@ Public Class DocumentTests
     End Sub
 
     ' The .docx writer keeps what the reader models: saved, loaded again and analysed, the document gives the
-    ' same text, numbering, table, picture, header and footer, its highlights and bookmarks; re-analysing
-    ' renames the bookmarks whose names are taken.
+    ' same text, numbering, sections, table, picture, comment, fields, header and footer, character formatting,
+    ' its highlights and bookmarks; re-analysing renames the bookmarks whose names are taken.
     <Fact>
     Public Sub Sauvegarde_PuisRelecture_GardeLeDocument()
         Dim saved = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".docx")
@@ -216,7 +218,7 @@ Public Class DocumentTests
             rich.LoadDocument(brut)
             Assert.Equal(1, rich.Document.Comments.Count)
             Assert.Equal(2, rich.Document.Fields.Count)
-            Dim section = rich.Document.Sections(0)
+            Dim section = rich.Document.Sections(1)
             Assert.Equal("Projet", section.BeginUpdateHeader().GetText(section.BeginUpdateHeader().Range))
             Assert.Equal("Pied Projet", section.BeginUpdateFooter().GetText(section.BeginUpdateFooter().Range))
         End Using
@@ -226,6 +228,7 @@ Public Class DocumentTests
             Assert.Equal(1, rich.Document.Tables.Count)
             Assert.Equal(1, rich.Document.Images.Count)
             Assert.Equal(3, rich.Document.Bookmarks.Count)
+            Assert.Equal(2, rich.Document.Sections.Count)
             Dim doc As New Class_Document(rich.Document, New BindingList(Of Class_Erreur), New BindingList(Of Class_Paragraphe))
             doc.Regex_Import = New Class_Regex(Parametres())
             Assert.Equal(Color.Thistle.ToArgb(), Fond(doc, New Class_Paragraphe(0, rich.Document.Paragraphs(13).Range, Class_Paragraphe.TypePossibleParagraphe.Titre, "")).Value.ToArgb())
@@ -233,6 +236,13 @@ Public Class DocumentTests
             Assert.Equal({12, 13, 15}, doc.List.Select(Function(er) er.ParagrapheIndex).ToArray())
             Assert.Equal({"12_1", "13_1", "15_1"}, doc.List.Select(Function(er) er.Lieu.Name).ToArray())
             Assert.Equal(6, doc.BookC.Count)
+        End Using
+        Using wd = WordprocessingDocument.Open(saved, False)
+            Dim run = wd.MainDocumentPart.Document.Descendants(Of W.Run)().First(Function(r) r.InnerText = "descriptif")
+            Assert.NotNull(run.RunProperties.Bold)
+            Assert.NotNull(run.RunProperties.Italic)
+            Assert.Equal("FF0000", run.RunProperties.Color.Val.Value)
+            Assert.Equal("landscape", wd.MainDocumentPart.Document.Descendants(Of W.SectionProperties)().First().GetFirstChild(Of W.PageSize)().Orient.InnerText)
         End Using
     End Sub
 
@@ -311,6 +321,45 @@ Public Class DocumentTests
             Assert.StartsWith("{\rtf1", rtf)
             Assert.Contains("\b", rtf)
         End Using
+    End Sub
+
+    ' A .docx exported by LibreOffice (outline-numbered headings, a lettered list, a nested level, a restarted
+    ' list): its numbers turned into text are those LibreOffice shows. Runs where soffice is installed.
+    <Fact>
+    Public Sub LibreOffice_NumerosCommeLeTraitementDeTexte()
+        Dim soffice = {"/usr/bin/soffice", "/usr/local/bin/soffice"}.FirstOrDefault(Function(f) File.Exists(f))
+        If soffice Is Nothing Then Return
+        Dim dir = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N"))
+        Directory.CreateDirectory(dir)
+        Dim h = Function(n As Integer, t As String) "<text:h text:style-name=""Heading_20_" & n & """ text:outline-level=""" & n & """>" & t & "</text:h>"
+        Dim item = Function(t As String) "<text:list-item><text:p>" & t & "</text:p></text:list-item>"
+        Dim fodt = "<?xml version=""1.0"" encoding=""UTF-8""?><office:document xmlns:office=""urn:oasis:names:tc:opendocument:xmlns:office:1.0"" xmlns:style=""urn:oasis:names:tc:opendocument:xmlns:style:1.0"" " &
+            "xmlns:text=""urn:oasis:names:tc:opendocument:xmlns:text:1.0"" office:version=""1.2"" office:mimetype=""application/vnd.oasis.opendocument.text""><office:styles>" &
+            String.Concat(Enumerable.Range(1, 3).Select(Function(n) "<style:style style:name=""Heading_20_" & n & """ style:display-name=""Heading " & n & """ style:family=""paragraph"" style:default-outline-level=""" & n & """/>")) &
+            "<text:outline-style style:name=""Outline"">" & String.Concat(Enumerable.Range(1, 3).Select(Function(n) "<text:outline-level-style text:level=""" & n & """ style:num-format=""1"" text:display-levels=""" & n & """/>")) &
+            "</text:outline-style><text:list-style style:name=""L1""><text:list-level-style-number text:level=""1"" style:num-format=""a"" style:num-suffix="")""/>" &
+            "<text:list-level-style-number text:level=""2"" style:num-format=""I"" style:num-suffix="".""/></text:list-style></office:styles><office:body><office:text>" &
+            h(2, "Avant") & h(1, "Généralités") & "<text:p>Texte</text:p>" & h(2, "Objet") & h(3, "Détail") & h(2, "Portée") &
+            "<text:list text:style-name=""L1"">" & item("premier") & "<text:list-item><text:p>second</text:p><text:list>" & item("sous") & "</text:list></text:list-item></text:list>" &
+            h(1, "Gros oeuvre") & h(2, "Murs") & "<text:list text:style-name=""L1"" text:continue-numbering=""false"">" & item("reprise") & "</text:list></office:text></office:body></office:document>"
+        File.WriteAllText(Path.Combine(dir, "lo.fodt"), fodt)
+        For Each target In {"docx", "txt:Text (encoded):UTF8"}
+            Dim psi As New ProcessStartInfo(soffice, "-env:UserInstallation=file://" & dir & "/profil --headless --convert-to """ & target & """ --outdir " & dir & " " & Path.Combine(dir, "lo.fodt")) With {.UseShellExecute = False}
+            psi.RedirectStandardOutput = True : psi.RedirectStandardError = True
+            Using pr = Process.Start(psi)
+                pr.StandardOutput.ReadToEnd() : pr.StandardError.ReadToEnd()
+                pr.WaitForExit(180000)
+            End Using
+        Next
+        Dim attendu = File.ReadAllLines(Path.Combine(dir, "lo.txt")).Select(Function(l) l.Trim(ChrW(&HFEFF), " "c).Replace(" ", "")).ToArray()
+        Using rich As New RichEditControl
+            rich.LoadDocument(Path.Combine(dir, "lo.docx"))
+            Class_Document.SupprimerTitreEtRempalcer(New DevExpress.XtraEditors.ProgressBarControl, rich.Document, New Opt With {.PreserveOriginalNumbering = True})
+            Dim lus = rich.Document.Paragraphs.Select(Function(p) rich.Document.GetText(p.Range).Replace(vbTab, "").Replace(" ", "")).ToArray()
+            Assert.Equal(attendu, lus)
+            Assert.Equal("2.1.1Détail", lus(4))
+        End Using
+        Directory.Delete(dir, True)
     End Sub
 
     ' A Word 97 .doc is refused with a plain message.

@@ -41,7 +41,12 @@ Public Class SelectionTests
     End Function
 
     Private Shared Function PagesTexte() As List(Of Class_PdfThumb)
-        Return Vignettes(PdfManuel({Nothing, "BT /F1 24 Tf 72 700 Td (Page un) Tj ET"}, {Nothing, "BT /F1 24 Tf 72 700 Td (Page deux) Tj ET"}, {Nothing, "BT /F1 24 Tf 72 700 Td (Page trois) Tj ET"}))
+        Dim pdf = PdfManuel({Nothing, "BT /F1 24 Tf 72 700 Td (Page un) Tj ET"}, {Nothing, "BT /F1 24 Tf 72 700 Td (Page deux) Tj ET"}, {Nothing, "BT /F1 24 Tf 72 700 Td (Page trois) Tj ET"})
+        Try
+            Return Vignettes(pdf)
+        Finally
+            File.Delete(pdf)
+        End Try
     End Function
 
     Private Shared Function Membre(objet As Object, nom As String) As Object
