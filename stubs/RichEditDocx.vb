@@ -558,24 +558,30 @@ Namespace DevExpress.XtraRichEdit.API.Native
             Dim starts As New Dictionary(Of Integer, List(Of Tuple(Of Integer, String)))
             Dim ends As New Dictionary(Of Integer, List(Of Tuple(Of Integer, String)))
             Dim addEv = Sub(d As Dictionary(Of Integer, List(Of Tuple(Of Integer, String))), p As Integer, key As Integer, xml As String)
-                            p = System.Math.Max(0, System.Math.Min(p, n - 1))
                             If Not d.ContainsKey(p) Then d(p) = New List(Of Tuple(Of Integer, String))
                             d(p).Add(Tuple.Create(key, xml))
                         End Sub
-            For Each b In sd.BookmarkList.Items
+            ' A span's start and end markers; an empty span (after clamping to the last mark) gets both at once.
+            Dim span = Sub(r As DocumentRange, startXml As String, endXml As String)
+                           Dim a As Integer = System.Math.Max(0, System.Math.Min(r.Start.Pos, n - 1)), b As Integer = System.Math.Max(0, System.Math.Min(r.End.Pos, n - 1))
+                           If b <= a Then
+                               addEv(starts, a, -a, startXml & endXml)
+                           Else
+                               addEv(starts, a, -b, startXml)
+                               addEv(ends, b, -a, endXml)
+                           End If
+                       End Sub
+            For Each bm In sd.BookmarkList.Items
                 Dim id As Integer = c.NextId : c.NextId += 1
-                addEv(starts, b.Range.Start.Pos, -b.Range.End.Pos, "<w:bookmarkStart w:id=""" & id & """ w:name=""" & X(b.Name) & """/>")
-                addEv(ends, b.Range.End.Pos, -b.Range.Start.Pos, "<w:bookmarkEnd w:id=""" & id & """/>")
+                span(bm.Range, "<w:bookmarkStart w:id=""" & id & """ w:name=""" & X(bm.Name) & """/>", "<w:bookmarkEnd w:id=""" & id & """/>")
             Next
             For Each f In sd.FieldList
-                addEv(starts, f.Range.Start.Pos, -f.Range.End.Pos, "<w:r><w:fldChar w:fldCharType=""begin""/></w:r><w:r><w:instrText xml:space=""preserve""> " & X(f.Code) & " </w:instrText></w:r><w:r><w:fldChar w:fldCharType=""separate""/></w:r>")
-                addEv(ends, f.Range.End.Pos, -f.Range.Start.Pos, "<w:r><w:fldChar w:fldCharType=""end""/></w:r>")
+                span(f.Range, "<w:r><w:fldChar w:fldCharType=""begin""/></w:r><w:r><w:instrText xml:space=""preserve""> " & X(f.Code) & " </w:instrText></w:r><w:r><w:fldChar w:fldCharType=""separate""/></w:r>",
+                     "<w:r><w:fldChar w:fldCharType=""end""/></w:r>")
             Next
             If sd Is c.Doc Then
                 For i As Integer = 0 To c.Doc.CommentList.Count - 1
-                    Dim cm As Comment = c.Doc.CommentList(i)
-                    addEv(starts, cm.Range.Start.Pos, -cm.Range.End.Pos, "<w:commentRangeStart w:id=""" & i & """/>")
-                    addEv(ends, cm.Range.End.Pos, -cm.Range.Start.Pos, "<w:commentRangeEnd w:id=""" & i & """/><w:r><w:commentReference w:id=""" & i & """/></w:r>")
+                    span(c.Doc.CommentList(i).Range, "<w:commentRangeStart w:id=""" & i & """/>", "<w:commentRangeEnd w:id=""" & i & """/><w:r><w:commentReference w:id=""" & i & """/></w:r>")
                 Next
             End If
             Dim gridCount As New Dictionary(Of TableDef, Integer)
@@ -647,7 +653,7 @@ Namespace DevExpress.XtraRichEdit.API.Native
                 If evs Then
                     closeRun()
                     If ends.ContainsKey(k) Then
-                        For Each ev In ends(k).OrderBy(Function(t) -t.Item1)
+                        For Each ev In ends(k).OrderBy(Function(t) t.Item1)
                             sb.Append(ev.Item2)
                         Next
                     End If

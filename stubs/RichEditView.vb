@@ -284,7 +284,7 @@ Namespace DevExpress.XtraRichEdit
             End If
             Dim cx As Single
             Dim cl As LineBox = Locate(g, Doc.CaretPosition.ToInt(), cx)
-            If cl IsNot Nothing AndAlso Focused Then g.DrawLine(Pens.Black, cx, cl.Y - scroll.Value, cx, cl.Y + cl.H - scroll.Value)
+            If cl IsNot Nothing Then g.DrawLine(If(Focused, Pens.Black, Pens.Gray), cx, cl.Y - scroll.Value, cx, cl.Y + cl.H - scroll.Value)
             MyBase.OnPaint(e)
         End Sub
 

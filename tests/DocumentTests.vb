@@ -83,10 +83,12 @@ Public Class DocumentTests
     ' headings from their style, a comment, a localisation, a picture, a table, a PAGE field, a repeated
     ' title, a numbering gap, a missing parent.
     Friend Shared Function Descriptif() As String
-        Dim fb = "<w:r><w:fldChar w:fldCharType=""begin""/></w:r><w:r><w:instrText xml:space=""preserve""> TOC \o ""1-3"" </w:instrText></w:r><w:r><w:fldChar w:fldCharType=""separate""/></w:r>"
+        Dim fld = Function(code As String) "<w:r><w:fldChar w:fldCharType=""begin""/></w:r><w:r><w:instrText xml:space=""preserve""> " & code & " </w:instrText></w:r><w:r><w:fldChar w:fldCharType=""separate""/></w:r>"
+        Dim fin = "<w:r><w:fldChar w:fldCharType=""end""/></w:r>"
+        Dim entree = Function(num As String, titre As String, debut As String) "<w:p><w:pPr><w:pStyle w:val=""TOC1""/></w:pPr>" & debut & "<w:hyperlink w:anchor=""_Toc" & num & """><w:r><w:t>" & num &
+            "</w:t></w:r><w:r><w:tab/><w:t>" & titre & "</w:t></w:r><w:r><w:tab/></w:r>" & fld("PAGEREF _Toc" & num & " \h") & "<w:r><w:t>3</w:t></w:r>" & fin & "</w:hyperlink></w:p>"
         Dim body = Para("SOMMAIRE") &
-            "<w:p><w:pPr><w:pStyle w:val=""TOC1""/></w:pPr>" & fb & "<w:r><w:t>1</w:t></w:r><w:r><w:tab/><w:t>Généralités 3</w:t></w:r></w:p>" &
-            Para("1.1{tab}Objet 3", "TOC1", "<w:r><w:fldChar w:fldCharType=""end""/></w:r>") &
+            "<w:sdt><w:sdtPr/><w:sdtContent>" & entree("1", "Généralités", fld("TOC \o ""1-3"" \h")) & entree("1.1", "Objet", "") & "<w:p>" & fin & "</w:p></w:sdtContent></w:sdt>" &
             Para("Généralités", "Heading1") &
             "<w:p><w:r><w:t xml:space=""preserve"">Texte </w:t></w:r><w:commentRangeStart w:id=""0""/><w:r><w:t>général.</w:t></w:r><w:commentRangeEnd w:id=""0""/><w:r><w:commentReference w:id=""0""/></w:r></w:p>" &
             Para("Objet", "Heading2") & Para("LOCALISATION : Bâtiment A") & Para("Description avec image ", Nothing, "{img}") &
@@ -154,8 +156,8 @@ Public Class DocumentTests
         params.Lire_tableau = True
         Using rich As New RichEditControl
             Dim doc = Analyser(rich, Descriptif(), params)
-            Assert.Equal(2, rich.Document.Fields.Count)
-            Assert.Equal("1" & vbTab & "Généralités 3", doc.ListParagraphe(0).TextNonRtf)
+            Assert.Equal(4, rich.Document.Fields.Count)
+            Assert.Equal("1" & vbTab & "Généralités" & vbTab & "3", doc.ListParagraphe(0).TextNonRtf)
             Assert.Equal("Voir page 7", doc.ListParagraphe.First(Function(p) p.TextNonRtf.StartsWith("Voir")).TextNonRtf)
             Dim cellule = doc.ListParagraphe.First(Function(p) p.TextNonRtf = "2.5 cellule")
             Assert.Equal(Class_Paragraphe.TypePossibleParagraphe.TitreErrone, cellule.Type)
@@ -217,7 +219,7 @@ Public Class DocumentTests
             rich.SaveDocument(brut, DevExpress.XtraRichEdit.DocumentFormat.OpenXml)
             rich.LoadDocument(brut)
             Assert.Equal(1, rich.Document.Comments.Count)
-            Assert.Equal(2, rich.Document.Fields.Count)
+            Assert.Equal(4, rich.Document.Fields.Count)
             Dim section = rich.Document.Sections(1)
             Assert.Equal("Projet", section.BeginUpdateHeader().GetText(section.BeginUpdateHeader().Range))
             Assert.Equal("Pied Projet", section.BeginUpdateFooter().GetText(section.BeginUpdateFooter().Range))

@@ -6,8 +6,9 @@ cd "$(dirname "$0")"
 dotnet build ImportDescriptifWord.Tests.vbproj -c Release -nologo -v q -p:HELPER= -o bin/run
 cd bin/run
 export MONO_IOMAP=all
-runner="${NUGET_PACKAGES:-$HOME/.nuget/packages}/xunit.runner.console/2.9.3/tools/net472/xunit.console.exe"
-cmd=(mono "$runner" ImportDescriptifWord.Tests.dll -parallel none -noshadow -xml results.xml "$@")
+# The runner sits beside the tests, so that the program's Application.StartupPath is this folder.
+cp -n "${NUGET_PACKAGES:-$HOME/.nuget/packages}"/xunit.runner.console/2.9.3/tools/net472/* .
+cmd=(mono xunit.console.exe ImportDescriptifWord.Tests.dll -parallel none -noshadow -xml results.xml "$@")
 set +e
 if [ -z "$DISPLAY" ]; then xvfb-run -a -s "-screen 0 1280x1024x24" "${cmd[@]}"; else "${cmd[@]}"; fi
 rc=$?

@@ -1,0 +1,95 @@
+Imports System.Reflection
+Imports DocumentFormat.OpenXml.Packaging
+Imports Mono.Data.Sqlite
+Imports W = DocumentFormat.OpenXml.Wordprocessing
+
+' Jobs 1 to 15 in one run of Main, answered as a user answers each window it shows: the document chosen,
+' page 2 left out, the correction screen ended with Terminer despite its doubt, a wrong extension refused
+' in the save dialog, then the .mddx written.
+Public Class ImportTests
+    Private Shared Sub Ecrire(fichier As String, pages As String()())
+        Using doc = WordprocessingDocument.Create(fichier, DocumentFormat.OpenXml.WordprocessingDocumentType.Document)
+            Dim corps As New W.Body()
+            For p = 0 To pages.Length - 1
+                For Each ligne In pages(p)
+                    corps.Append(New W.Paragraph(New W.Run(New W.Text(ligne))))
+                Next
+                If p < pages.Length - 1 Then corps.Append(New W.Paragraph(New W.Run(New W.Break() With {.Type = W.BreakValues.Page})))
+            Next
+            doc.AddMainDocumentPart().Document = New W.Document(corps)
+        End Using
+    End Sub
+
+    Private Shared Function Enfants(c As Control) As IEnumerable(Of Control)
+        Return c.Controls.Cast(Of Control).SelectMany(Function(e) {e}.Concat(Enfants(e)))
+    End Function
+
+    Private Shared Function Membre(o As Object, nom As String) As Object
+        Return o.GetType().GetProperty(nom, BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic).GetValue(o)
+    End Function
+
+    ' Fills the file name box of Mono's file dialog and presses its first button (Open or Save).
+    Private Shared Sub Choisir(dialogue As Form, fichier As String)
+        Dim tous = Enfants(dialogue).ToList()
+        tous.OfType(Of ComboBox).First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = fichier
+        tous.OfType(Of Button).First(Function(b) {"Open", "Save"}.Contains(b.Text.Replace("&", ""))).PerformClick()
+    End Sub
+
+    <Fact>
+    Public Sub Main_ImporteLeDocumentDansUnFichierMddx()
+        Dim dossier = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString())
+        Directory.CreateDirectory(dossier)
+        Dim docx = Path.Combine(dossier, "Descriptif.docx")
+        Ecrire(docx, {New String() {"Sommaire", "1 Gros oeuvre", "Fondations.", "1.1 Murs", "Murs en parpaing.", "LOCALISATION : Rez-de-chaussée"},
+                      New String() {"Page de garde à enlever"},
+                      New String() {"1.3 Dalles", "Dalle béton.", "2 Second oeuvre"}})
+        Dim vus As New List(Of String), sauvegardes = 0, traites As New HashSet(Of Form)
+        ' Each answer is posted, so that the timer is free again while the window it opens runs its own loop.
+        Dim minuterie As New Timer With {.Interval = 100}
+        AddHandler minuterie.Tick,
+            Sub()
+                For Each f In Application.OpenForms.Cast(Of Form).Where(Function(x) x.Visible AndAlso traites.Add(x)).ToList()
+                    If f.Text = "Sélection du document à importer" Then
+                        f.BeginInvoke(Sub() Choisir(f, docx))
+                    ElseIf TypeOf f Is frm_SelectionDesPagesEnPdf Then
+                        f.BeginInvoke(Sub()
+                                          CType(Membre(f, "TileView1"), DevExpress.XtraGrid.Views.Tile.TileView).FocusedRowHandle = 1
+                                          CType(Membre(f, "Deselectionner"), DevExpress.XtraBars.BarItem).PerformClick()
+                                          CType(Membre(f, "btn_terminer"), Button).PerformClick()
+                                      End Sub)
+                    ElseIf TypeOf f Is frm_CorrecteurDocxEtRtf Then
+                        f.BeginInvoke(Sub() CType(Membre(f, "btn_terminer"), DevExpress.XtraBars.BarItem).PerformClick())
+                    ElseIf f.GetType().Name = "MessageBoxForm" Then
+                        vus.Add(CStr(f.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(f)))
+                        f.DialogResult = If(Enfants(f).OfType(Of Button).Any(Function(b) b.Text.Replace("&", "") = "Yes"), DialogResult.Yes, DialogResult.OK)
+                    ElseIf Enfants(f).OfType(Of Button).Any(Function(b) b.Text.Replace("&", "") = "Save") Then
+                        sauvegardes += 1
+                        Dim nom = If(sauvegardes = 1, "Affaire.txt", "Affaire.mddx")
+                        f.BeginInvoke(Sub() Choisir(f, Path.Combine(dossier, nom)))
+                    Else
+                        traites.Remove(f)
+                    End If
+                Next
+            End Sub
+        minuterie.Start()
+        Try
+            GetType(Class_Article).Assembly.GetType("ImportDescriptifWord.Main").GetMethod("Main").Invoke(Nothing, Nothing)
+        Finally
+            minuterie.Dispose()
+        End Try
+
+        Assert.Contains(vus, Function(m) m.Contains("malgrès la présence de doutes"))
+        Assert.Contains(vus, Function(m) m.Contains("doit être enregistré au format mddx"))
+        Dim articles As New List(Of String)
+        Using cnx As New SqliteConnection("Data Source=" & Path.Combine(dossier, "Affaire.mddx"))
+            cnx.Open()
+            Using cmd As New SqliteCommand("SELECT a.EnTete, p.EnTete, d.Rtf, l.Rtf FROM Articles a LEFT JOIN Articles p ON p.ID = a.Pere LEFT JOIN Descriptions d ON d.ID = a.Id_Description LEFT JOIN Localisations l ON l.ID = a.Id_Localisation WHERE a.ID > 2 ORDER BY a.ID", cnx), r = cmd.ExecuteReader()
+                While r.Read()
+                    articles.Add(String.Join("|", r.GetValue(0), r.GetValue(1), r.GetValue(2).ToString().Contains("Fondations"), r.GetValue(3).ToString().Contains("Rez-de-chauss"), (r.GetValue(2).ToString() & r.GetValue(3).ToString()).Contains("garde")))
+                End While
+            End Using
+        End Using
+        Assert.Equal({"1||True|False|False", "1.1|1|False|True|False", "2||False|False|False"}, articles)
+        Directory.Delete(dossier, True)
+    End Sub
+End Class
