@@ -1,6 +1,6 @@
-' Stand-in for DevExpress XtraRichEdit's controls: RichEditControl (a real control showing its Document in an
-' inner RichTextBox, following the document's changes and the caret), RichEditDocumentServer (the same document
-' without a view), their options, events and enums.
+' Stand-in for DevExpress XtraRichEdit's controls: RichEditControl (a real control that paints its Document,
+' see RichEditView.vb, following the document's changes and the caret), RichEditDocumentServer (the same
+' document without a view), their options, events and enums.
 Imports DevExpress.XtraRichEdit.API.Native
 
 Namespace DevExpress.XtraRichEdit

@@ -295,15 +295,28 @@ Namespace DevExpress.XtraRichEdit.API.Native
             Dim t As New TableDef With {.RawPr = tbl.Element(W + "tblPr")?.ToString(SaveOptions.DisableFormatting),
                                         .RawGrid = tbl.Element(W + "tblGrid")?.ToString(SaveOptions.DisableFormatting)}
             Dim nested As Boolean = c.Cell IsNot Nothing
-            For Each tr In tbl.Elements(W + "tr")
+            For Each tr In Inner(tbl, "tr")
                 Dim row As New TableRow With {.Table = t, .RawPr = tr.Element(W + "trPr")?.ToString(SaveOptions.DisableFormatting)}
-                For Each tc In tr.Elements(W + "tc")
+                For Each tc In Inner(tr, "tc")
                     If Not nested Then c.Cell = New TableCell With {.Row = row, .RawPr = tc.Element(W + "tcPr")?.ToString(SaveOptions.DisableFormatting)}
                     ReadBlocks(c, tc)
                 Next
             Next
             If Not nested Then c.Cell = Nothing
         End Sub
+
+        ' Rows of a table, cells of a row: also those wrapped in content controls or custom XML.
+        Private Function Inner(el As XElement, name As String) As IEnumerable(Of XElement)
+            Dim r As New List(Of XElement)
+            For Each ch In el.Elements()
+                Select Case ch.Name.LocalName
+                    Case name : r.Add(ch)
+                    Case "sdt" : If ch.Element(W + "sdtContent") IsNot Nothing Then r.AddRange(Inner(ch.Element(W + "sdtContent"), name))
+                    Case "customXml" : r.AddRange(Inner(ch, name))
+                End Select
+            Next
+            Return r
+        End Function
 
         Private Sub ReadPara(c As Ctx, p As XElement)
             Dim pPr As XElement = p.Element(W + "pPr")

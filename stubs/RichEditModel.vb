@@ -169,11 +169,6 @@ Namespace DevExpress.XtraRichEdit.API.Native
             NumChanged(0)
             Append(NewMark(p, f))
         End Sub
-        Friend ReadOnly Property Length As Integer
-            Get
-                Return Chars.Count
-            End Get
-        End Property
 
         Friend Sub Touch()
             Version += 1
@@ -546,7 +541,6 @@ Namespace DevExpress.XtraRichEdit.API.Native
         Friend Nums As New Dictionary(Of Integer, NumDef)
         Friend DefaultChar As New CharFmt
         Friend CommentList As New List(Of Comment)
-        Friend NumVersion As Integer
         Friend RawParts As New Dictionary(Of String, String)   ' docx parts kept as read: "styles", "numbering", "theme", "fontTable"
         Private caret As DocumentPosition
         Friend Event CaretMoved()
@@ -563,7 +557,6 @@ Namespace DevExpress.XtraRichEdit.API.Native
             DefaultChar = New CharFmt With {.Font = "Calibri", .Size = 11}
             Styles.Add(New StyleDef With {.Id = "Normal", .Name = "Normal", .Kind = "paragraph", .IsDefault = True})
             Styles.Add(New StyleDef With {.Id = "DefaultParagraphFont", .Name = "Default Paragraph Font", .Kind = "character", .IsDefault = True})
-            NumVersion += 1
         End Sub
 
         ' Empties the document entirely (no paragraph left); readers append, then EnsureEndMark.
@@ -691,7 +684,6 @@ Namespace DevExpress.XtraRichEdit.API.Native
             End If
             EnsureEndMark()
             caret = Nothing
-            NumVersion += 1
             NumChanged(0)
             Touch()
         End Sub
@@ -708,15 +700,6 @@ Namespace DevExpress.XtraRichEdit.API.Native
             End If
         End Sub
 
-        Public Sub LoadDocument(path As String, format As DocumentFormat)
-            LoadFile(path, format)
-        End Sub
-        Public Sub LoadDocument(path As String)
-            LoadFile(path, DocumentFormat.Undefined)
-        End Sub
-        Public Sub SaveDocument(path As String, format As DocumentFormat)
-            SaveFile(path, format)
-        End Sub
     End Class
 
     Public Class DocumentPosition
@@ -737,12 +720,6 @@ Namespace DevExpress.XtraRichEdit.API.Native
         End Operator
         Public Shared Operator <=(a As DocumentPosition, b As DocumentPosition) As Boolean
             Return a.Pos <= b.Pos
-        End Operator
-        Public Shared Operator >(a As DocumentPosition, b As DocumentPosition) As Boolean
-            Return a.Pos > b.Pos
-        End Operator
-        Public Shared Operator <(a As DocumentPosition, b As DocumentPosition) As Boolean
-            Return a.Pos < b.Pos
         End Operator
     End Class
 
@@ -769,8 +746,6 @@ Namespace DevExpress.XtraRichEdit.API.Native
         Public Function BeginUpdateDocument() As SubDocument
             Return S.Doc
         End Function
-        Public Sub EndUpdateDocument(document As SubDocument)
-        End Sub
     End Class
 
     Public Class Paragraph
@@ -874,7 +849,6 @@ Namespace DevExpress.XtraRichEdit.API.Native
     End Class
 
     Public Class FieldCollection
-        Implements IEnumerable(Of Field)
         Private ReadOnly l As List(Of Field)
         Friend Sub New(doc As SubDocument)
             l = doc.FieldList.OrderBy(Function(f) f.Range.Start.Pos).ThenByDescending(Function(f) f.Range.End.Pos).ToList()
@@ -884,22 +858,11 @@ Namespace DevExpress.XtraRichEdit.API.Native
                 Return l.Count
             End Get
         End Property
-        Default Public ReadOnly Property Item(i As Integer) As Field
-            Get
-                Return l(i)
-            End Get
-        End Property
         Public ReadOnly Property Last As Field
             Get
                 Return l.LastOrDefault()
             End Get
         End Property
-        Public Function GetEnumerator() As IEnumerator(Of Field) Implements IEnumerable(Of Field).GetEnumerator
-            Return l.GetEnumerator()
-        End Function
-        Private Function GetEnumerator1() As IEnumerator Implements IEnumerable.GetEnumerator
-            Return l.GetEnumerator()
-        End Function
     End Class
 
     Public Class Bookmark
@@ -954,8 +917,8 @@ Namespace DevExpress.XtraRichEdit.API.Native
 
     Public Class Comment
         Public ReadOnly Property Range As DocumentRange
-        Public Property Author As String = ""
-        Public Property [Date] As DateTime = DateTime.Now
+        Friend Author As String = ""
+        Friend [Date] As DateTime = DateTime.Now
         Friend Text As String = ""
         Friend Sub New(range As DocumentRange)
             Me.Range = range
@@ -971,11 +934,6 @@ Namespace DevExpress.XtraRichEdit.API.Native
         Public ReadOnly Property Count As Integer
             Get
                 Return doc.CommentList.Count
-            End Get
-        End Property
-        Default Public ReadOnly Property Item(i As Integer) As Comment
-            Get
-                Return doc.CommentList(i)
             End Get
         End Property
         Public Sub Remove(comment As Comment)
@@ -1009,16 +967,6 @@ Namespace DevExpress.XtraRichEdit.API.Native
             Next
             Return r
         End Function
-        Public ReadOnly Property Count As Integer
-            Get
-                Return All().Count
-            End Get
-        End Property
-        Default Public ReadOnly Property Item(i As Integer) As NativeTable
-            Get
-                Return All()(i)
-            End Get
-        End Property
         ' The tables that overlap the range.
         Public Function [Get](range As DocumentRange) As List(Of NativeTable)
             Return All().Where(Function(t) t.Range.Start.Pos < Math.Max(range.End.Pos, range.Start.Pos + 1) AndAlso t.Range.End.Pos > range.Start.Pos).ToList()

@@ -32,6 +32,7 @@ Namespace DevExpress.XtraRichEdit
         Private ReadOnly images As New Dictionary(Of ImageData, Image)
         Private Shared ReadOnly Typo As StringFormat = MakeFormat()
         Private Const Pad As Single = 8
+        Private Shared ReadOnly MeasureBitmap As New Bitmap(1, 1)   ' layout measures without a window handle
 
         Private Shared Function MakeFormat() As StringFormat
             Dim f As StringFormat = DirectCast(StringFormat.GenericTypographic.Clone(), StringFormat)
@@ -193,7 +194,7 @@ Namespace DevExpress.XtraRichEdit
 
         Private Sub EnsureLayout()
             If LayoutDirty OrElse layoutWidth <> ClientSize.Width Then
-                Using g As Graphics = CreateGraphics()
+                Using g As Graphics = Graphics.FromImage(MeasureBitmap)
                     DoLayout(g)
                 End Using
             End If
@@ -227,7 +228,7 @@ Namespace DevExpress.XtraRichEdit
             Dim y As Single = pt.Y + scroll.Value
             Dim ln As LineBox = lines.LastOrDefault(Function(l) l.Y <= y)
             If ln Is Nothing Then Return 0
-            Using g As Graphics = CreateGraphics()
+            Using g As Graphics = Graphics.FromImage(MeasureBitmap)
                 For Each p In ln.Pieces
                     If p.Pos = -1 Then Continue For
                     If pt.X - Pad < p.X + p.W Then
@@ -297,7 +298,7 @@ Namespace DevExpress.XtraRichEdit
             EnsureLayout()
             Dim x As Single
             Dim ln As LineBox
-            Using g As Graphics = CreateGraphics()
+            Using g As Graphics = Graphics.FromImage(MeasureBitmap)
                 ln = Locate(g, Doc.CaretPosition.ToInt(), x)
             End Using
             If ln Is Nothing Then Return
@@ -356,7 +357,7 @@ Namespace DevExpress.XtraRichEdit
                 Case Keys.Up, Keys.Down, Keys.PageUp, Keys.PageDown
                     Dim x As Single
                     Dim ln As LineBox
-                    Using g As Graphics = CreateGraphics()
+                    Using g As Graphics = Graphics.FromImage(MeasureBitmap)
                         ln = Locate(g, c, x)
                     End Using
                     If ln Is Nothing Then Return

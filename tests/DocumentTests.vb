@@ -1,7 +1,6 @@
 Imports DocumentFormat.OpenXml.Packaging
 Imports W = DocumentFormat.OpenXml.Wordprocessing
 Imports DevExpress.XtraRichEdit
-Imports DevExpress.XtraRichEdit.API.Native
 Imports Opt = DevExpress.XtraRichEdit.API.Native.Implementation.TextFragmentOptions
 
 ' Issue 3: the rich-edit document model as the analysis uses it. The tests write their own .docx (and one .rtf),
@@ -227,7 +226,7 @@ Public Class DocumentTests
         Using rich As New RichEditControl
             rich.LoadDocument(saved)
             Assert.Equal(texte, rich.Document.GetText(rich.Document.Range, New Opt With {.PreserveOriginalNumbering = True}))
-            Assert.Equal(1, rich.Document.Tables.Count)
+            Assert.Single(rich.Document.Tables.Get(rich.Document.Range))
             Assert.Equal(1, rich.Document.Images.Count)
             Assert.Equal(3, rich.Document.Bookmarks.Count)
             Assert.Equal(2, rich.Document.Sections.Count)
@@ -325,43 +324,16 @@ Public Class DocumentTests
         End Using
     End Sub
 
-    ' A .docx exported by LibreOffice (outline-numbered headings, a lettered list, a nested level, a restarted
-    ' list): its numbers turned into text are those LibreOffice shows. Runs where soffice is installed.
+    ' A .docx exported by LibreOffice 7.4 (outline-numbered headings, a lettered list, a nested level, a restarted
+    ' list): its numbers turned into text are those LibreOffice shows in its own text export.
     <Fact>
     Public Sub LibreOffice_NumerosCommeLeTraitementDeTexte()
-        Dim soffice = {"/usr/bin/soffice", "/usr/local/bin/soffice"}.FirstOrDefault(Function(f) File.Exists(f))
-        If soffice Is Nothing Then Return
-        Dim dir = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N"))
-        Directory.CreateDirectory(dir)
-        Dim h = Function(n As Integer, t As String) "<text:h text:style-name=""Heading_20_" & n & """ text:outline-level=""" & n & """>" & t & "</text:h>"
-        Dim item = Function(t As String) "<text:list-item><text:p>" & t & "</text:p></text:list-item>"
-        Dim fodt = "<?xml version=""1.0"" encoding=""UTF-8""?><office:document xmlns:office=""urn:oasis:names:tc:opendocument:xmlns:office:1.0"" xmlns:style=""urn:oasis:names:tc:opendocument:xmlns:style:1.0"" " &
-            "xmlns:text=""urn:oasis:names:tc:opendocument:xmlns:text:1.0"" office:version=""1.2"" office:mimetype=""application/vnd.oasis.opendocument.text""><office:styles>" &
-            String.Concat(Enumerable.Range(1, 3).Select(Function(n) "<style:style style:name=""Heading_20_" & n & """ style:display-name=""Heading " & n & """ style:family=""paragraph"" style:default-outline-level=""" & n & """/>")) &
-            "<text:outline-style style:name=""Outline"">" & String.Concat(Enumerable.Range(1, 3).Select(Function(n) "<text:outline-level-style text:level=""" & n & """ style:num-format=""1"" text:display-levels=""" & n & """/>")) &
-            "</text:outline-style><text:list-style style:name=""L1""><text:list-level-style-number text:level=""1"" style:num-format=""a"" style:num-suffix="")""/>" &
-            "<text:list-level-style-number text:level=""2"" style:num-format=""I"" style:num-suffix="".""/></text:list-style></office:styles><office:body><office:text>" &
-            h(2, "Avant") & h(1, "Généralités") & "<text:p>Texte</text:p>" & h(2, "Objet") & h(3, "Détail") & h(2, "Portée") &
-            "<text:list text:style-name=""L1"">" & item("premier") & "<text:list-item><text:p>second</text:p><text:list>" & item("sous") & "</text:list></text:list-item></text:list>" &
-            h(1, "Gros oeuvre") & h(2, "Murs") & "<text:list text:style-name=""L1"" text:continue-numbering=""false"">" & item("reprise") & "</text:list></office:text></office:body></office:document>"
-        File.WriteAllText(Path.Combine(dir, "lo.fodt"), fodt)
-        For Each target In {"docx", "txt:Text (encoded):UTF8"}
-            Dim psi As New ProcessStartInfo(soffice, "-env:UserInstallation=file://" & dir & "/profil --headless --convert-to """ & target & """ --outdir " & dir & " " & Path.Combine(dir, "lo.fodt")) With {.UseShellExecute = False}
-            psi.RedirectStandardOutput = True : psi.RedirectStandardError = True
-            Using pr = Process.Start(psi)
-                pr.StandardOutput.ReadToEnd() : pr.StandardError.ReadToEnd()
-                pr.WaitForExit(180000)
-            End Using
-        Next
-        Dim attendu = File.ReadAllLines(Path.Combine(dir, "lo.txt")).Select(Function(l) l.Trim(ChrW(&HFEFF), " "c).Replace(" ", "")).ToArray()
+        Dim attendu = {"1.1Avant", "2Généralités", "Texte", "2.1Objet", "2.1.1Détail", "2.2Portée", "a)premier", "b)second", "I.sous", "3Grosoeuvre", "3.1Murs", "a)reprise"}
         Using rich As New RichEditControl
-            rich.LoadDocument(Path.Combine(dir, "lo.docx"))
+            rich.LoadDocument(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "data", "NumerotationLibreOffice.docx"))
             Class_Document.SupprimerTitreEtRempalcer(New DevExpress.XtraEditors.ProgressBarControl, rich.Document, New Opt With {.PreserveOriginalNumbering = True})
-            Dim lus = rich.Document.Paragraphs.Select(Function(p) rich.Document.GetText(p.Range).Replace(vbTab, "").Replace(" ", "")).ToArray()
-            Assert.Equal(attendu, lus)
-            Assert.Equal("2.1.1Détail", lus(4))
+            Assert.Equal(attendu, rich.Document.Paragraphs.Select(Function(p) rich.Document.GetText(p.Range).Replace(vbTab, "").Replace(" ", "")).ToArray())
         End Using
-        Directory.Delete(dir, True)
     End Sub
 
     ' A Word 97 .doc is refused with a plain message.

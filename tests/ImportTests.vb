@@ -92,4 +92,28 @@ Public Class ImportTests
         Assert.Equal({"1||True|False|False", "1.1|1|False|True|False", "2||False|False|False"}, articles)
         Directory.Delete(dossier, True)
     End Sub
+
+    Private Shared Function Lancer(exe As String, args As String) As Process
+        Return Process.Start(New ProcessStartInfo(exe, args) With {.UseShellExecute = False, .RedirectStandardError = True})
+    End Function
+
+    ' Job 1: the program started as a user starts it shows the open dialog, and Cancel (Escape) ends it quietly.
+    <Fact>
+    Public Sub Demarrage_DialogueOuvert_AnnulerTermineSansMessage()
+        Using programme = Lancer("mono", """" & Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "ImportDescriptifWord.exe") & """")
+            Dim vu = False
+            For essai = 1 To 100
+                Using recherche = Lancer("xdotool", "search --onlyvisible --name ""document .* importer""")
+                    recherche.WaitForExit()
+                    vu = recherche.ExitCode = 0
+                End Using
+                If vu Then Exit For
+                Threading.Thread.Sleep(200)
+            Next
+            Assert.True(vu)
+            Lancer("xdotool", "key Escape").WaitForExit()
+            Assert.True(programme.WaitForExit(20000))
+            Assert.Equal(0, programme.ExitCode)
+        End Using
+    End Sub
 End Class
