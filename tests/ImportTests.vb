@@ -4,7 +4,7 @@ Imports Mono.Data.Sqlite
 Imports W = DocumentFormat.OpenXml.Wordprocessing
 
 ' Jobs 1 to 15 in one run of Main, answered as a user answers each window it shows: the document chosen,
-' page 2 left out, the correction screen ended with Terminer despite its doubt, a wrong extension refused
+' its formatting removed (the preview built again, the button then disabled), page 2 left out, the correction screen ended with Terminer despite its doubt, a wrong extension refused
 ' in the save dialog, then the .mddx written.
 Public Class ImportTests
     Private Shared Sub Ecrire(fichier As String, pages As String()())
@@ -12,7 +12,10 @@ Public Class ImportTests
             Dim corps As New W.Body()
             For p = 0 To pages.Length - 1
                 For Each ligne In pages(p)
-                    corps.Append(New W.Paragraph(New W.Run(New W.Text(ligne))))
+                    ' A line starting with * is bold.
+                    Dim run As New W.Run(New W.Text(ligne.TrimStart("*"c)))
+                    If ligne.StartsWith("*") Then run.PrependChild(New W.RunProperties(New W.Bold()))
+                    corps.Append(New W.Paragraph(run))
                 Next
                 If p < pages.Length - 1 Then corps.Append(New W.Paragraph(New W.Run(New W.Break() With {.Type = W.BreakValues.Page})))
             Next
@@ -40,10 +43,10 @@ Public Class ImportTests
         Dim dossier = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString())
         Directory.CreateDirectory(dossier)
         Dim docx = Path.Combine(dossier, "Descriptif.docx")
-        Ecrire(docx, {New String() {"Sommaire", "1 Gros oeuvre", "Fondations.", "1.1 Murs", "Murs en parpaing.", "LOCALISATION : Rez-de-chaussée"},
+        Ecrire(docx, {New String() {"Sommaire", "1 Gros oeuvre", "*Fondations.", "1.1 Murs", "Murs en parpaing.", "LOCALISATION : Rez-de-chaussée"},
                       New String() {"Page de garde à enlever"},
                       New String() {"1.3 Dalles", "Dalle béton.", "2 Second oeuvre"}})
-        Dim vus As New List(Of String), sauvegardes = 0, traites As New HashSet(Of Form)
+        Dim vus As New List(Of String), sauvegardes = 0, traites As New HashSet(Of Form), mise_en_forme_enlevee = False, bouton_actif = True
         ' Each answer is posted, so that the timer is free again while the window it opens runs its own loop.
         Dim minuterie As New Timer With {.Interval = 100}
         AddHandler minuterie.Tick,
@@ -51,7 +54,11 @@ Public Class ImportTests
                 For Each f In Application.OpenForms.Cast(Of Form).Where(Function(x) x.Visible AndAlso traites.Add(x)).ToList()
                     If f.Text = "Sélection du document à importer" Then
                         f.BeginInvoke(Sub() Choisir(f, docx))
+                    ElseIf TypeOf f Is frm_SelectionDesPagesEnPdf AndAlso Not mise_en_forme_enlevee Then
+                        mise_en_forme_enlevee = True
+                        f.BeginInvoke(Sub() CType(Membre(f, "btn_supp_formatting"), DevExpress.XtraBars.BarItem).PerformClick())
                     ElseIf TypeOf f Is frm_SelectionDesPagesEnPdf Then
+                        bouton_actif = CType(Membre(f, "btn_supp_formatting"), DevExpress.XtraBars.BarItem).Enabled
                         f.BeginInvoke(Sub()
                                           CType(Membre(f, "TileView1"), DevExpress.XtraGrid.Views.Tile.TileView).FocusedRowHandle = 1
                                           CType(Membre(f, "Deselectionner"), DevExpress.XtraBars.BarItem).PerformClick()
@@ -78,17 +85,20 @@ Public Class ImportTests
             minuterie.Dispose()
         End Try
 
+        Assert.False(bouton_actif)
         Assert.Contains(vus, Function(m) m.Contains("malgrès la présence de doutes"))
         Assert.Contains(vus, Function(m) m.Contains("doit être enregistré au format mddx"))
-        Dim articles As New List(Of String)
+        Dim articles As New List(Of String), descriptionFondations = ""
         Using cnx As New SqliteConnection("Data Source=" & Path.Combine(dossier, "Affaire.mddx"))
             cnx.Open()
             Using cmd As New SqliteCommand("SELECT a.EnTete, p.EnTete, d.Rtf, l.Rtf FROM Articles a LEFT JOIN Articles p ON p.ID = a.Pere LEFT JOIN Descriptions d ON d.ID = a.Id_Description LEFT JOIN Localisations l ON l.ID = a.Id_Localisation WHERE a.ID > 2 ORDER BY a.ID", cnx), r = cmd.ExecuteReader()
                 While r.Read()
+                    If r.GetValue(2).ToString().Contains("Fondations") Then descriptionFondations = r.GetValue(2).ToString()
                     articles.Add(String.Join("|", r.GetValue(0), r.GetValue(1), r.GetValue(2).ToString().Contains("Fondations"), r.GetValue(3).ToString().Contains("Rez-de-chauss"), (r.GetValue(2).ToString() & r.GetValue(3).ToString()).Contains("garde")))
                 End While
             End Using
         End Using
+        Assert.DoesNotContain("\b", descriptionFondations)
         Assert.Equal({"1||True|False|False", "1.1|1|False|True|False", "2||False|False|False"}, articles)
         Directory.Delete(dossier, True)
     End Sub
