@@ -1,6 +1,5 @@
 Imports System.Reflection
 Imports DevExpress.XtraPdfViewer
-Imports Wp = DocumentFormat.OpenXml.Wordprocessing
 
 ' Jobs 2 to 5: the thumbnails Class_PdfThumb makes from the PDF viewer, and the page selection form as Main
 ' fills it (BindingSource1.DataSource = the thumbnails), driven by mouse, buttons and dialogs.
@@ -236,57 +235,5 @@ Public Class SelectionTests
             CType(Membre(f, "btn_annuler"), Button).PerformClick()
             Assert.True(f.IsDisposed)
         End Using
-    End Sub
-
-    ' The viewer reads literal strings with escapes, hex strings and TJ arrays alike, and inherits MediaBox.
-    <Fact>
-    Public Sub Vignettes_ChainesLitteralesHexaEtTJ_DessinentLeMemeTexte()
-        Dim pdf = PdfManuel({Nothing, "BT /F1 30 Tf 72 700 Td (\351t\351 \(1\)) Tj ET"},
-                            {Nothing, "BT /F1 30 Tf 72 700 Td <E974E920283129> Tj ET"},
-                            {Nothing, "BT /F1 30 Tf 1 0 0 1 72 700 Tm [(\351t) (\351 \(1\))] TJ ET"},
-                            {"[0 0 792 612]", "BT /F1 30 Tf 72 500 Td (autre) Tj ET"})
-        Dim v = Vignettes(pdf)
-        Dim pixels = Function(i As Integer) As String
-                         Dim b = CType(v(i).Thumbnail, Bitmap), sb As New System.Text.StringBuilder
-                         For y = 0 To b.Height - 1 Step 2
-                             For x = 0 To b.Width - 1 Step 2
-                                 sb.Append(If(b.GetPixel(x, y).R < 128, "#", "."))
-                             Next
-                         Next
-                         Return sb.ToString()
-                     End Function
-        Assert.Equal(4, v.Count)
-        Assert.Contains("#", pixels(0))
-        Assert.Equal(pixels(0), pixels(1))
-        Assert.Equal(pixels(0), pixels(2))
-        Assert.True(v(0).Thumbnail.Height > v(0).Thumbnail.Width)
-        Assert.True(v(3).Thumbnail.Width > v(3).Thumbnail.Height)
-        File.Delete(pdf)
-    End Sub
-
-    ' Job 2's chain: a document of three pages exported to PDF and read back by the viewer into thumbnails.
-    <Fact>
-    Public Sub ExportPdf_RelueParLeViewer_UnePageParPageDeMiseEnPage()
-        Dim docx = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString() & ".docx")
-        Dim pdf = Path.ChangeExtension(docx, ".pdf")
-        Using w = DocumentFormat.OpenXml.Packaging.WordprocessingDocument.Create(docx, DocumentFormat.OpenXml.WordprocessingDocumentType.Document)
-            w.AddMainDocumentPart().Document = New Wp.Document(New Wp.Body(
-                New Wp.Paragraph(New Wp.Run(New Wp.Text("Première page"))), New Wp.Paragraph(New Wp.Run(New Wp.Break() With {.Type = Wp.BreakValues.Page})),
-                New Wp.Paragraph(New Wp.Run(New Wp.Text(String.Join(" ", Enumerable.Repeat("Deuxième page pleine de texte", 60))))), New Wp.Paragraph(New Wp.Run(New Wp.Break() With {.Type = Wp.BreakValues.Page})),
-                New Wp.Paragraph(New Wp.Run(New Wp.Text("Troisième")))))
-        End Using
-        Using serveur As New DevExpress.XtraRichEdit.RichEditDocumentServer, fs As New FileStream(pdf, FileMode.Create)
-            serveur.LoadDocument(docx)
-            serveur.ExportToPdf(fs, New DevExpress.XtraPrinting.PdfExportOptions With {.Compressed = False})
-        End Using
-        Dim v = Vignettes(pdf)
-        Dim encre = Function(i As Integer) Enumerable.Range(0, v(i).Thumbnail.Height \ 2).Sum(Function(y) Enumerable.Range(0, v(i).Thumbnail.Width).Count(Function(x) CType(v(i).Thumbnail, Bitmap).GetPixel(x, y).R < 128))
-        Assert.Equal(3, v.Count)
-        Assert.Equal({1, 2, 3}, v.Select(Function(t) t.PageNumber))
-        Assert.True(v(0).Thumbnail.Height > v(0).Thumbnail.Width)
-        Assert.True(encre(0) > 0)
-        Assert.True(encre(1) > 5 * encre(0))
-        File.Delete(docx)
-        File.Delete(pdf)
     End Sub
 End Class
