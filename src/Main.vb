@@ -59,6 +59,8 @@ Module Main
                 Using frm_SelectionDesPagesEnPdf As New frm_SelectionDesPagesEnPdf
                     frm_SelectionDesPagesEnPdf.BindingSource1.DataSource = ListPDFThumb
                     frm_SelectionDesPagesEnPdf.btn_supp_formatting.Enabled = AccepterSectionSupprimee
+                    ' Each pass reads the settings afresh, so its lists do not add to those of the pass before.
+                    Class_Parametres_import = New Class_Parametres_import
                     Dim RegistreEcriture As New Registre.Registre(True)
                     Dim SDossierMug As String = "SOFTWARE\TALSAVAN\MultiDoc12"
                     Dim SDossierMugOptions As String = "\Options"

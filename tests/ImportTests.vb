@@ -99,6 +99,11 @@ Public Class ImportTests
             End Using
         End Using
         Assert.DoesNotContain("\b", descriptionFondations)
+        ' The settings read again at each pass of the preview replace those of the pass before.
+        Using cnx As New SqliteConnection("Data Source=" & Path.Combine(dossier, "Affaire.mddx")), cmd As New SqliteCommand("SELECT COUNT(*) - COUNT(DISTINCT Texte) FROM Prefixes", cnx)
+            cnx.Open()
+            Assert.Equal(0L, cmd.ExecuteScalar())
+        End Using
         Assert.Equal({"1||True|False|False", "1.1|1|False|True|False", "2||False|False|False"}, articles)
         Directory.Delete(dossier, True)
     End Sub
