@@ -109,25 +109,28 @@ Public Class ImportTests
     End Sub
 
     Private Shared Function Lancer(exe As String, args As String) As Process
-        Return Process.Start(New ProcessStartInfo(exe, args) With {.UseShellExecute = False, .RedirectStandardError = True})
+        Return Process.Start(New ProcessStartInfo(exe, args) With {.UseShellExecute = False, .RedirectStandardOutput = True})
     End Function
 
     ' Job 1: the program started as a user starts it shows the open dialog, and Cancel (Escape) ends it quietly.
     <Fact>
     Public Sub Demarrage_DialogueOuvert_AnnulerTermineSansMessage()
-        Using programme = Lancer("mono", """" & Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "ImportDescriptifWord.exe") & """")
-            Dim vu = False
+        Using programme = Process.Start(New ProcessStartInfo("mono", """" & Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "ImportDescriptifWord.exe") & """") With {.UseShellExecute = False})
+            Dim fenetre = ""
             For essai = 1 To 100
                 Using recherche = Lancer("xdotool", "search --onlyvisible --name ""document .* importer""")
+                    fenetre = recherche.StandardOutput.ReadToEnd().Trim()
                     recherche.WaitForExit()
-                    vu = recherche.ExitCode = 0
                 End Using
-                If vu Then Exit For
+                If fenetre <> "" Then Exit For
                 Threading.Thread.Sleep(200)
             Next
-            Assert.True(vu)
-            Lancer("xdotool", "key Escape").WaitForExit()
-            Assert.True(programme.WaitForExit(20000))
+            Assert.NotEqual("", fenetre)
+            ' Other tests' windows may hold the focus: the dialog is given it first.
+            Lancer("xdotool", "windowfocus " & fenetre.Split(CChar(vbLf))(0) & " key Escape").WaitForExit()
+            Dim fini = programme.WaitForExit(20000)
+            If Not fini Then programme.Kill()
+            Assert.True(fini)
             Assert.Equal(0, programme.ExitCode)
         End Using
     End Sub
