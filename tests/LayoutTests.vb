@@ -50,6 +50,11 @@ Public Class LayoutTests
         Dim docx As String = MakeDocx()
         Dim thumbs = ChargementPDF(docx)
         Assert.Equal(4, thumbs.Count)
+        ' The viewer reads the pages back: their sizes shape the thumbnails, their text is drawn.
+        Assert.True(thumbs(0).Thumbnail.Height > thumbs(0).Thumbnail.Width)
+        Assert.True(thumbs(2).Thumbnail.Width > thumbs(2).Thumbnail.Height)
+        Dim b = CType(thumbs(0).Thumbnail, Bitmap)
+        Assert.Contains(Enumerable.Range(0, b.Width * b.Height), Function(i) b.GetPixel(i Mod b.Width, i \ b.Width).R < 128)
         Dim pdf As String = Path.Combine(Application.StartupPath, "Document_PDF.pdf")
         Dim info As String = Run("pdfinfo", "-f 1 -l 4 """ & pdf & """")
         Assert.Contains("TALSAVAN", info)
