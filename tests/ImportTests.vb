@@ -4,7 +4,8 @@ Imports Mono.Data.Sqlite
 Imports W = DocumentFormat.OpenXml.Wordprocessing
 
 ' Jobs 1 to 15 in one run of Main, answered as a user answers each window it shows: the document chosen,
-' its formatting removed (the preview built again, the button then disabled), page 2 left out, the correction screen ended with Terminer despite its doubt, a wrong extension refused
+' its formatting removed (the preview built again, the button then disabled), page 2 left out, the
+' correction screen ended with Terminer despite its doubt, a wrong extension and a file held open refused
 ' in the save dialog, then the .mddx written.
 Public Class ImportTests
     Private Shared Sub Ecrire(fichier As String, pages As String()())
@@ -46,6 +47,8 @@ Public Class ImportTests
         Ecrire(docx, {New String() {"Sommaire", "1 Gros oeuvre", "*Fondations.", "1.1 Murs", "Murs en parpaing.", "LOCALISATION : Rez-de-chaussée"},
                       New String() {"Page de garde à enlever"},
                       New String() {"1.3 Dalles", "Dalle béton.", "2 Second oeuvre"}})
+        ' The target exists and is held open, as by another program, until the third try.
+        Dim verrou As New FileStream(Path.Combine(dossier, "Affaire.mddx"), FileMode.Create, FileAccess.ReadWrite, FileShare.None)
         Dim vus As New List(Of String), sauvegardes = 0, traites As New HashSet(Of Form), mise_en_forme_enlevee = False, bouton_actif = True
         ' Each answer is posted, so that the timer is free again while the window it opens runs its own loop.
         Dim minuterie As New Timer With {.Interval = 100}
@@ -71,6 +74,7 @@ Public Class ImportTests
                         f.DialogResult = If(Enfants(f).OfType(Of Button).Any(Function(b) b.Text.Replace("&", "") = "Yes"), DialogResult.Yes, DialogResult.OK)
                     ElseIf Enfants(f).OfType(Of Button).Any(Function(b) b.Text.Replace("&", "") = "Save") Then
                         sauvegardes += 1
+                        If sauvegardes = 3 Then verrou.Dispose()
                         Dim nom = If(sauvegardes = 1, "Affaire.txt", "Affaire.mddx")
                         f.BeginInvoke(Sub() Choisir(f, Path.Combine(dossier, nom)))
                     Else
@@ -88,6 +92,7 @@ Public Class ImportTests
         Assert.False(bouton_actif)
         Assert.Contains(vus, Function(m) m.Contains("malgrès la présence de doutes"))
         Assert.Contains(vus, Function(m) m.Contains("doit être enregistré au format mddx"))
+        Assert.Contains(vus, Function(m) m.Contains("Le fichier ne doit pas être ouvert"))
         Dim articles As New List(Of String), descriptionFondations = ""
         Using cnx As New SqliteConnection("Data Source=" & Path.Combine(dossier, "Affaire.mddx"))
             cnx.Open()
