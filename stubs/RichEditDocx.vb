@@ -3,7 +3,6 @@
 ' written back from it. What the model holds round-trips: paragraphs, text, styles and list numbering (kept as
 ' read when the document came from a .docx), character formatting, fields, comments, tables, bookmarks,
 ' pictures, sections with their headers and footers.
-Imports System.Xml.Linq
 Imports DocumentFormat.OpenXml.Packaging
 Imports DocumentFormat.OpenXml
 
