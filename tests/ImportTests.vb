@@ -24,14 +24,6 @@ Public Class ImportTests
         End Using
     End Sub
 
-    Private Shared Function Enfants(c As Control) As IEnumerable(Of Control)
-        Return c.Controls.Cast(Of Control).SelectMany(Function(e) {e}.Concat(Enfants(e)))
-    End Function
-
-    Private Shared Function Membre(o As Object, nom As String) As Object
-        Return o.GetType().GetProperty(nom, BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic).GetValue(o)
-    End Function
-
     ' Fills the file name box of Mono's file dialog and presses its first button (Open or Save).
     Private Shared Sub Choisir(dialogue As Form, fichier As String)
         Dim tous = Enfants(dialogue).ToList()

@@ -49,39 +49,35 @@ Public Class OptionsTests
         Return p
     End Function
 
-    Private Shared Function M(objet As Object, nom As String) As Object
-        Return objet.GetType().GetProperty(nom, BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic).GetValue(objet)
-    End Function
-
     ' The tab page a user opens before working a list.
     Private Shared Sub Onglet(o As frm_Options, page As String)
-        CType(M(o, "XtraTabControl1"), DevExpress.XtraTab.XtraTabControl).SelectedTabPage = CType(M(o, page), DevExpress.XtraTab.XtraTabPage)
+        CType(Membre(o, "XtraTabControl1"), DevExpress.XtraTab.XtraTabControl).SelectedTabPage = CType(Membre(o, page), DevExpress.XtraTab.XtraTabPage)
         Application.DoEvents()
     End Sub
 
     ' Typing at the end of a field, one key at a time.
     Private Shared Sub Taper(o As frm_Options, champ As String, texte As String)
-        Dim t = CType(M(o, champ), TextBox)
+        Dim t = CType(Membre(o, champ), TextBox)
         For Each c In texte : t.Text &= c : Next
     End Sub
 
     Private Shared Sub Cliquer(o As frm_Options, bouton As String)
-        CType(M(o, bouton), Button).PerformClick()
+        CType(Membre(o, bouton), Button).PerformClick()
     End Sub
 
     Private Shared Function Rouge(o As frm_Options, label As String) As Boolean
-        Return CType(M(o, label), Control).Visible
+        Return CType(Membre(o, label), Control).Visible
     End Function
 
     ' What a list's grid shows, row by row.
     Private Shared Function Grille(o As frm_Options, vue As String) As String()
-        Dim v = CType(M(o, vue), DevExpress.XtraGrid.Views.Grid.GridView)
+        Dim v = CType(Membre(o, vue), DevExpress.XtraGrid.Views.Grid.GridView)
         Return Enumerable.Range(0, v.DataRowCount).Select(Function(i) CStr(v.GetRowCellValue(i, v.Columns(0)))).ToArray()
     End Function
 
     ' Removes an entry as a user does: chosen in the combo, then the remove button.
     Private Shared Sub Enlever(o As frm_Options, combo As String, texte As String, bouton As String)
-        Dim c = CType(M(o, combo), ComboBox)
+        Dim c = CType(Membre(o, combo), ComboBox)
         c.SelectedIndex = c.Items.IndexOf(texte)
         Cliquer(o, bouton)
     End Sub
@@ -107,23 +103,14 @@ Public Class OptionsTests
                                End Try
                            End Sub
         t.Start()
-        Dim tabs = CType(M(f, "RibbonControl1"), Control).Controls.OfType(Of TabControl).Single()
+        Dim tabs = CType(Membre(f, "RibbonControl1"), Control).Controls.OfType(Of TabControl).Single()
         tabs.SelectedTab = tabs.TabPages.Cast(Of TabPage).Single(Function(p) p.Text = "Options")
         Application.DoEvents()
-        Tous(tabs.SelectedTab).OfType(Of Button).Single(Function(b) b.Text = "Options").PerformClick()
+        Enfants(tabs.SelectedTab).OfType(Of Button).Single(Function(b) b.Text = "Options").PerformClick()
         t.Dispose()
         If erreur IsNot Nothing Then Throw New Exception("dans le dialogue", erreur)
         Assert.True(vu)
         Return f
-    End Function
-
-    Private Shared Function Tous(c As Control) As List(Of Control)
-        Dim l As New List(Of Control)
-        For Each e As Control In c.Controls
-            l.Add(e)
-            l.AddRange(Tous(e))
-        Next
-        Return l
     End Function
 
     <Fact>
@@ -135,7 +122,7 @@ Public Class OptionsTests
                               Assert.False(Rouge(o, "lab_interdit_localisation"))
                               Taper(o, "text_add_localisation", "2")
                               Assert.True(Rouge(o, "lab_interdit_localisation"))
-                              Assert.Equal("Zone", CType(M(o, "text_add_localisation"), TextBox).Text)
+                              Assert.Equal("Zone", CType(Membre(o, "text_add_localisation"), TextBox).Text)
                               Cliquer(o, "btn_Add_localisation")
                               Assert.Equal({"LOCALISATION", "LIEU", "Zone"}, Grille(o, "GridView1"))
                               Enlever(o, "combo_localisation", "LIEU", "btn_Remove_localisation")
@@ -158,7 +145,7 @@ Public Class OptionsTests
                               Taper(o, "champ_sep", "a")
                               Assert.True(Rouge(o, "lab_interdit_sep"))
                               Taper(o, "champ_sep", "5")
-                              Assert.Equal("", CType(M(o, "champ_sep"), TextBox).Text)
+                              Assert.Equal("", CType(Membre(o, "champ_sep"), TextBox).Text)
                               Taper(o, "champ_sep", ";")
                               Assert.False(Rouge(o, "lab_interdit_sep"))
                               Cliquer(o, "btn_add_sep")
@@ -180,7 +167,7 @@ Public Class OptionsTests
                               Onglet(o, "page_prefixes")
                               Taper(o, "TextEdit_add_prefixes", "Tranche/")
                               Assert.True(Rouge(o, "lab_int_prefixes"))
-                              Assert.Equal("Tranche", CType(M(o, "TextEdit_add_prefixes"), TextBox).Text)
+                              Assert.Equal("Tranche", CType(Membre(o, "TextEdit_add_prefixes"), TextBox).Text)
                               Cliquer(o, "SimpleButton_add_prefixes")
                               Enlever(o, "combo_prefixes", "Lots", "SimpleButton_remove_prefixes")
                               Onglet(o, "page_suffixes")
@@ -204,15 +191,15 @@ Public Class OptionsTests
     Public Sub CasesEtDossier_Valider_LusAuDemarrageSuivant()
         Call New Registre.Registre(True).Ecrire(Cle & "\Lire_tableau", "Parametres", "True")
         Using f = Options(Sub(o)
-                              Assert.True(CType(M(o, "check_tableau"), CheckBox).Checked)
-                              Assert.True(CType(M(o, "check_prefixes"), CheckBox).Checked)
-                              Assert.True(CType(M(o, "check_supp_field"), CheckBox).Checked)
-                              Assert.False(CType(M(o, "check_casse"), CheckBox).Checked)
-                              CType(M(o, "check_casse"), CheckBox).Checked = True
-                              CType(M(o, "check_suffixes"), CheckBox).Checked = True
-                              CType(M(o, "check_prefixes"), CheckBox).Checked = False
-                              CType(M(o, "check_supp_field"), CheckBox).Checked = False
-                              CType(M(o, "texte_chemin_sauvegarde"), TextBox).Text = "/tmp/sauvegardes"
+                              Assert.True(CType(Membre(o, "check_tableau"), CheckBox).Checked)
+                              Assert.True(CType(Membre(o, "check_prefixes"), CheckBox).Checked)
+                              Assert.True(CType(Membre(o, "check_supp_field"), CheckBox).Checked)
+                              Assert.False(CType(Membre(o, "check_casse"), CheckBox).Checked)
+                              CType(Membre(o, "check_casse"), CheckBox).Checked = True
+                              CType(Membre(o, "check_suffixes"), CheckBox).Checked = True
+                              CType(Membre(o, "check_prefixes"), CheckBox).Checked = False
+                              CType(Membre(o, "check_supp_field"), CheckBox).Checked = False
+                              CType(Membre(o, "texte_chemin_sauvegarde"), TextBox).Text = "/tmp/sauvegardes"
                               Cliquer(o, "btn_terminer")
                           End Sub)
             Assert.True(f.Parametres_Import.Lire_casse)
@@ -232,7 +219,7 @@ Public Class OptionsTests
         Using f = Options(Sub(o)
                               Taper(o, "text_add_localisation", "Zone")
                               Cliquer(o, "btn_Add_localisation")
-                              CType(M(o, "check_casse"), CheckBox).Checked = True
+                              CType(Membre(o, "check_casse"), CheckBox).Checked = True
                               Cliquer(o, "btn_annuler")
                           End Sub)
             Assert.Equal({"LOCALISATION", "LIEU"}, f.Parametres_Import.ListLocalisation)

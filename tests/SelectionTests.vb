@@ -48,10 +48,6 @@ Public Class SelectionTests
         End Try
     End Function
 
-    Private Shared Function Membre(objet As Object, nom As String) As Object
-        Return objet.GetType().GetProperty(nom, BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic).GetValue(objet)
-    End Function
-
     Private Shared Function Ouvrir() As frm_SelectionDesPagesEnPdf
         Dim f As New frm_SelectionDesPagesEnPdf
         CType(Membre(f, "BindingSource1"), BindingSource).DataSource = PagesTexte()
@@ -124,15 +120,6 @@ Public Class SelectionTests
                            End Sub
         t.Start()
     End Sub
-
-    Private Shared Function Enfants(c As Control) As List(Of Control)
-        Dim l As New List(Of Control)
-        For Each e As Control In c.Controls
-            l.Add(e)
-            l.AddRange(Enfants(e))
-        Next
-        Return l
-    End Function
 
     <Fact>
     Public Sub ClicSurUneTuile_PuisTerminer_DonneLesPagesLaisseesEnBaseZero()
