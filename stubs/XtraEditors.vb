@@ -40,10 +40,14 @@ Namespace DevExpress.XtraEditors
         Inherits Form
         Public ReadOnly Property IconOptions As New FormIconOptions(Me)
         ' A child's Disposed handler may dispose the form again while it is being disposed, or dispose a
-        ' dialog from inside its modal loop, which Mono's loop does not survive: that dialog is disposed
-        ' by its owner once the loop has ended.
+        ' dialog from inside its modal loop, which Mono's loop does not survive: as under Windows, that
+        ' ends the loop (with Cancel where no DialogResult is set yet), and the owner disposes the dialog.
         Protected Overrides Sub Dispose(disposing As Boolean)
-            If Me.Disposing OrElse (disposing AndAlso Modal AndAlso Visible) Then Return
+            If Me.Disposing Then Return
+            If disposing AndAlso Modal AndAlso Visible Then
+                If DialogResult = DialogResult.None Then DialogResult = DialogResult.Cancel
+                Return
+            End If
             MyBase.Dispose(disposing)
         End Sub
     End Class

@@ -212,15 +212,23 @@ Public Class SelectionTests
         End Using
     End Sub
 
+    ' Shown as Main shows it: No keeps the screen, Yes ends its modal loop with Cancel.
     <Fact>
-    Public Sub Annuler_DemandeConfirmation()
-        Using f = Ouvrir()
-            Repondre("Annulation", "No")
-            CType(Membre(f, "btn_annuler"), Button).PerformClick()
-            Assert.False(f.IsDisposed)
-            Repondre("Annulation", "Yes")
-            CType(Membre(f, "btn_annuler"), Button).PerformClick()
-            Assert.True(f.IsDisposed)
+    Public Sub Annuler_DemandeConfirmation_PuisRendCancel()
+        Using f As New frm_SelectionDesPagesEnPdf
+            CType(Membre(f, "BindingSource1"), BindingSource).DataSource = PagesTexte()
+            Dim resteOuvert = False
+            AddHandler f.Shown, Sub()
+                                    Repondre("Annulation", "No")
+                                    CType(Membre(f, "btn_annuler"), Button).PerformClick()
+                                    resteOuvert = f.Visible AndAlso f.DialogResult = DialogResult.None
+                                    Repondre("Annulation", "Yes")
+                                    CType(Membre(f, "btn_annuler"), Button).PerformClick()
+                                    ' A loop that Yes did not end is ended with Abort, so the test fails instead of waiting.
+                                    If f.DialogResult = DialogResult.None Then f.DialogResult = DialogResult.Abort
+                                End Sub
+            Assert.Equal(DialogResult.Cancel, f.ShowDialog())
+            Assert.True(resteOuvert)
         End Using
     End Sub
 End Class
