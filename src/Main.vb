@@ -129,6 +129,7 @@ Module Main
 
                     ElseIf DialogAffichage = DialogResult.Retry Then
                         CheminFichierWord = frm_SelectionDesPagesEnPdf.GetChemin
+                        NomFichierImporte = System.IO.Path.GetFileNameWithoutExtension(CheminFichierWord)
                         AccepterSectionSupprimee = True
 
                     ElseIf DialogAffichage = DialogResult.Yes Then

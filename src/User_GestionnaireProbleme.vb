@@ -711,10 +711,11 @@ Public Class User_GestionnaireProbleme
                     End If
                 End If
             Next
-            ' fin is behind debut only when a block was opened after the last title and never
-            ' closed. Example: the last title starts at 5000 and a description opens at 5040, so
-            ' the block is closed at the end of the last paragraph.
-            If position_fin_paragraphe < position_debut_paragraphe Then
+            ' The walk is back to Titre only when a title closed the last block, so any other
+            ' state means a block opened after the last title is still open (a description closed
+            ' by a localisation leaves fin equal to debut). It is closed at the end of the last
+            ' paragraph.
+            If type_text_courant <> Class_Paragraphe.TypePossibleParagraphe.Titre Then
                 position_fin_paragraphe = Me.DocumentAtraitter.ListParagraphe.Last.ParagrapheRange.End.ToInt
                 ' Localisation is still true when the open block is a localisation. That case cuts
                 ' the heading the same way as above.

@@ -3,10 +3,10 @@ Imports DocumentFormat.OpenXml.Packaging
 Imports Mono.Data.Sqlite
 Imports W = DocumentFormat.OpenXml.Wordprocessing
 
-' Jobs 1 to 15 in one run of Main, answered as a user answers each window it shows: the document chosen,
-' its formatting removed (the preview built again, the button then disabled), page 2 left out, the
-' correction screen ended with Terminer despite its doubt, a wrong extension and a file held open refused
-' in the save dialog, then the .mddx written.
+' Jobs 1 to 15 in one run of Main, answered as a user answers each window it shows: a draft chosen, then
+' the document through Changer de fichier, its formatting removed (the preview built again, the button then
+' disabled), page 2 left out, the correction screen ended with Terminer despite its doubt, the name offered,
+' a wrong extension and a file held open refused in the save dialog, then the .mddx written.
 Public Class ImportTests
     Private Shared Sub Ecrire(fichier As String, pages As String()())
         Using doc = WordprocessingDocument.Create(fichier, DocumentFormat.OpenXml.WordprocessingDocumentType.Document)
@@ -38,20 +38,25 @@ Public Class ImportTests
         Dim docx = Path.Combine(dossier, "Descriptif.docx")
         Ecrire(docx, {New String() {"Sommaire", "1 Gros oeuvre", "*Fondations.", "1.1 Murs", "Murs en parpaing.", "LOCALISATION : Rez-de-chaussée"},
                       New String() {"Page de garde à enlever"},
-                      New String() {"1.3 Dalles", "Dalle béton.", "2 Second oeuvre"}})
+                      New String() {"1.3 Dalles", "Dalle béton.", "2 Second oeuvre", "Cloisons placo.", "LIEU : Etage"}})
+        Dim brouillon = Path.Combine(dossier, "Brouillon.docx")
+        File.Copy(docx, brouillon)
         ' The target exists and is held open, as by another program, until the third try.
         Dim verrou As New FileStream(Path.Combine(dossier, "Affaire.mddx"), FileMode.Create, FileAccess.ReadWrite, FileShare.None)
-        Dim vus As New List(Of String), sauvegardes = 0, traites As New HashSet(Of Form), mise_en_forme_enlevee = False, bouton_actif = True
+        Dim vus As New List(Of String), sauvegardes = 0, traites As New HashSet(Of Form), ouvertures = 0, selections = 0, bouton_actif = True, nom_propose = ""
         ' Each answer is posted, so that the timer is free again while the window it opens runs its own loop.
         Dim minuterie As New Timer With {.Interval = 100}
         AddHandler minuterie.Tick,
             Sub()
                 For Each f In Application.OpenForms.Cast(Of Form).Where(Function(x) x.Visible AndAlso traites.Add(x)).ToList()
                     If f.Text = "Sélection du document à importer" Then
-                        f.BeginInvoke(Sub() Choisir(f, docx))
-                    ElseIf TypeOf f Is frm_SelectionDesPagesEnPdf AndAlso Not mise_en_forme_enlevee Then
-                        mise_en_forme_enlevee = True
-                        f.BeginInvoke(Sub() CType(Membre(f, "btn_supp_formatting"), DevExpress.XtraBars.BarItem).PerformClick())
+                        ouvertures += 1
+                        Dim choix = If(ouvertures = 1, brouillon, docx)
+                        f.BeginInvoke(Sub() Choisir(f, choix))
+                    ElseIf TypeOf f Is frm_SelectionDesPagesEnPdf AndAlso selections < 2 Then
+                        selections += 1
+                        Dim bouton = If(selections = 1, "ChangerFichier", "btn_supp_formatting")
+                        f.BeginInvoke(Sub() CType(Membre(f, bouton), DevExpress.XtraBars.BarItem).PerformClick())
                     ElseIf TypeOf f Is frm_SelectionDesPagesEnPdf Then
                         bouton_actif = CType(Membre(f, "btn_supp_formatting"), DevExpress.XtraBars.BarItem).Enabled
                         f.BeginInvoke(Sub()
@@ -66,6 +71,7 @@ Public Class ImportTests
                         f.DialogResult = If(Enfants(f).OfType(Of Button).Any(Function(b) b.Text.Replace("&", "") = "Yes"), DialogResult.Yes, DialogResult.OK)
                     ElseIf Enfants(f).OfType(Of Button).Any(Function(b) b.Text.Replace("&", "") = "Save") Then
                         sauvegardes += 1
+                        If sauvegardes = 1 Then nom_propose = Enfants(f).OfType(Of ComboBox).First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text
                         If sauvegardes = 3 Then verrou.Dispose()
                         Dim nom = If(sauvegardes = 1, "Affaire.txt", "Affaire.mddx")
                         f.BeginInvoke(Sub() Choisir(f, Path.Combine(dossier, nom)))
@@ -82,6 +88,7 @@ Public Class ImportTests
         End Try
 
         Assert.False(bouton_actif)
+        Assert.Equal("Descriptif.mddx", nom_propose)
         Assert.Contains(vus, Function(m) m.Contains("malgrès la présence de doutes"))
         Assert.Contains(vus, Function(m) m.Contains("doit être enregistré au format mddx"))
         Assert.Contains(vus, Function(m) m.Contains("Le fichier ne doit pas être ouvert"))
@@ -91,7 +98,9 @@ Public Class ImportTests
             Using cmd As New SqliteCommand("SELECT a.EnTete, p.EnTete, d.Rtf, l.Rtf FROM Articles a LEFT JOIN Articles p ON p.ID = a.Pere LEFT JOIN Descriptions d ON d.ID = a.Id_Description LEFT JOIN Localisations l ON l.ID = a.Id_Localisation WHERE a.ID > 2 ORDER BY a.ID", cnx), r = cmd.ExecuteReader()
                 While r.Read()
                     If r.GetValue(2).ToString().Contains("Fondations") Then descriptionFondations = r.GetValue(2).ToString()
-                    articles.Add(String.Join("|", r.GetValue(0), r.GetValue(1), r.GetValue(2).ToString().Contains("Fondations"), r.GetValue(3).ToString().Contains("Rez-de-chauss"), (r.GetValue(2).ToString() & r.GetValue(3).ToString()).Contains("garde")))
+                    ' The words of the document each article's description and localisation hold.
+                    Dim mots = Function(rtf As Object) String.Join("+", {"Fondations", "Cloisons", "Rez-de-chauss", "Etage", "garde"}.Where(Function(m) rtf.ToString().Contains(m)))
+                    articles.Add(String.Join("|", r.GetValue(0), r.GetValue(1), mots(r.GetValue(2)), mots(r.GetValue(3))))
                 End While
             End Using
         End Using
@@ -101,7 +110,7 @@ Public Class ImportTests
             cnx.Open()
             Assert.Equal(0L, cmd.ExecuteScalar())
         End Using
-        Assert.Equal({"1||True|False|False", "1.1|1|False|True|False", "2||False|False|False"}, articles)
+        Assert.Equal({"1||Fondations|", "1.1|1||Rez-de-chauss", "2||Cloisons|Etage"}, articles)
         Directory.Delete(dossier, True)
     End Sub
 
