@@ -225,7 +225,7 @@ Partial Class frm_Options
         '
         Me.check_casse.Location = New System.Drawing.Point(180, 210)
         Me.check_casse.Name = "check_casse"
-        Me.check_casse.Properties.Caption = "Sensible à la casse (différencie majuscules et minuscules)"
+        Me.check_casse.Properties.Caption = "Ignorer la casse (ne différencie pas majuscules et minuscules)"
         Me.check_casse.Size = New System.Drawing.Size(325, 18)
         Me.check_casse.TabIndex = 14
         '
