@@ -93,13 +93,13 @@ Public Class ImportTests
         Assert.Contains(vus, Function(m) m.Contains("doit être enregistré au format mddx"))
         Assert.Contains(vus, Function(m) m.Contains("Le fichier ne doit pas être ouvert"))
         Dim articles As New List(Of String), descriptionFondations = ""
+        ' The words of the document each article's description and localisation hold.
+        Dim mots = Function(rtf As Object) String.Join("+", {"Fondations", "Cloisons", "Rez-de-chauss", "Etage", "garde"}.Where(Function(m) rtf.ToString().Contains(m)))
         Using cnx As New SqliteConnection("Data Source=" & Path.Combine(dossier, "Affaire.mddx"))
             cnx.Open()
             Using cmd As New SqliteCommand("SELECT a.EnTete, p.EnTete, d.Rtf, l.Rtf FROM Articles a LEFT JOIN Articles p ON p.ID = a.Pere LEFT JOIN Descriptions d ON d.ID = a.Id_Description LEFT JOIN Localisations l ON l.ID = a.Id_Localisation WHERE a.ID > 2 ORDER BY a.ID", cnx), r = cmd.ExecuteReader()
                 While r.Read()
                     If r.GetValue(2).ToString().Contains("Fondations") Then descriptionFondations = r.GetValue(2).ToString()
-                    ' The words of the document each article's description and localisation hold.
-                    Dim mots = Function(rtf As Object) String.Join("+", {"Fondations", "Cloisons", "Rez-de-chauss", "Etage", "garde"}.Where(Function(m) rtf.ToString().Contains(m)))
                     articles.Add(String.Join("|", r.GetValue(0), r.GetValue(1), mots(r.GetValue(2)), mots(r.GetValue(3))))
                 End While
             End Using
