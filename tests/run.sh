@@ -8,6 +8,8 @@ cd bin/run
 export MONO_IOMAP=all
 # The runner sits beside the tests, so that the program's Application.StartupPath is this folder.
 cp -n "${NUGET_PACKAGES:-$HOME/.nuget/packages}"/xunit.runner.console/2.9.3/tools/net472/* .
+# A fresh HOME of its own: Mono's remembered dialog folder and settings store in ~/.mono neither reach nor change the tests.
+rm -rf home && mkdir home && export HOME="$PWD/home"
 cmd=(mono xunit.console.exe ImportDescriptifWord.Tests.dll -parallel none -noshadow -xml results.xml "$@")
 set +e
 if [ -z "$DISPLAY" ]; then xvfb-run -a -s "-screen 0 1280x1024x24" "${cmd[@]}"; else "${cmd[@]}"; fi
