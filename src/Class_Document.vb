@@ -271,17 +271,17 @@ Public Class Class_Document
     ''' <summary>
     ''' Turns list numbering into plain text: each numbered paragraph loses its list numbering and
     ''' gets the numbering text inserted at its start. Paragraphs are collected from last to first,
-    ''' so each insertion only shifts paragraphs already processed. Only paragraphs with a ListIndex
-    ''' above 0 are collected.
+    ''' so each insertion only shifts paragraphs already processed. Only paragraphs in a list (a
+    ''' ListIndex of 0 or more) are collected.
     ''' </summary>
     Public Shared Sub SupprimerTitreEtRempalcer(ByRef ProgressBar As DevExpress.XtraEditors.ProgressBarControl, ByRef DocumentRichEdit As DevExpress.XtraRichEdit.API.Native.Document, ByRef OptionText As DevExpress.XtraRichEdit.API.Native.Implementation.TextFragmentOptions)
         ' Ajouter paragraphe avec format heading dans une liste 
         Dim ParagrapheHeading As New BindingList(Of DevExpress.XtraRichEdit.API.Native.Paragraph)
-        ' ajouter tout paragraphe avec un listeindex >0 donc ici
+        ' ajouter tout paragraphe avec un listeindex >=0 donc ici
         For HP As Integer = CType(DocumentRichEdit, DevExpress.XtraRichEdit.API.Native.SubDocument).Paragraphs.Count - 1 To 0 Step -1
 
             ' Parcour de la table des paragraphes
-            If CType(DocumentRichEdit, DevExpress.XtraRichEdit.API.Native.SubDocument).Paragraphs.Item(HP).ListIndex > 0 Then
+            If CType(DocumentRichEdit, DevExpress.XtraRichEdit.API.Native.SubDocument).Paragraphs.Item(HP).ListIndex >= 0 Then
                 ParagrapheHeading.Add(CType(DocumentRichEdit, DevExpress.XtraRichEdit.API.Native.SubDocument).Paragraphs.Item(HP))
             End If
 
@@ -303,7 +303,7 @@ Public Class Class_Document
                 ProgressBar.EditValue += (100 / ParagrapheHeading.Count)
                 ProgressBar.Refresh()
 
-                If Paragraphe.ListIndex > 0 Then
+                If Paragraphe.ListIndex >= 0 Then
 
                     PreviousParagraphText = CType(DocumentRichEdit, DevExpress.XtraRichEdit.API.Native.SubDocument).GetText(Paragraphe.Range, OptionText)
                     CType(DocumentRichEdit, DevExpress.XtraRichEdit.API.Native.SubDocument).Paragraphs.RemoveNumberingFromParagraph(Paragraphe)

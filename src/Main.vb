@@ -219,6 +219,7 @@ Module Main
                     Using Rich As New RichEditControl
                         Rich.LoadDocument(Application.StartupPath & "\FichierWordSansSection.docx", DocumentFormat.OpenXml)
                         Class_Document.SupprimerTitreEtRempalcer(frm_Chargement.c_ProgressBarControl1, Rich.Document, New DevExpress.XtraRichEdit.API.Native.Implementation.TextFragmentOptions With {.PreserveOriginalNumbering = True})
+                        Rich.SaveDocument(Application.StartupPath & "\FichierWordSansSection.docx", DocumentFormat.OpenXml)
                     End Using
 
                     frm_Chargement.c_text.Text = "Etape 2 sur 3: Suppression des pages"

@@ -766,12 +766,12 @@ Namespace DevExpress.XtraRichEdit.API.Native
                 Return Doc.Rng(Doc.ParaStart(i), Mark.Idx + 1)
             End Get
         End Property
-        ' -1 without list numbering, else the list's number (lists numbered from 1 as in docx).
+        ' -1 without list numbering, else the index of its list among the document's lists, from 0.
         Public ReadOnly Property ListIndex As Integer
             Get
                 Dim lvl As Integer
                 Dim n As Integer = Doc.EffectiveNum(Mark.P, lvl)
-                Return If(n > 0, n, -1)
+                Return If(n > 0, Doc.Owner.Nums.Keys.ToList().IndexOf(n), -1)
             End Get
         End Property
     End Class

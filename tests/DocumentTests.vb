@@ -174,7 +174,7 @@ Public Class DocumentTests
             num("x", 2, 0) & num("y", 2, 1) & num("z", 2, 0) & num("w", 3, 0) & Para("texte")
         Using rich As New RichEditControl
             rich.LoadDocument(CreerDocx(body))
-            Assert.Equal(6, rich.Document.Paragraphs.Where(Function(p) p.ListIndex = 1).Count())
+            Assert.Equal(6, rich.Document.Paragraphs.Where(Function(p) p.ListIndex = 0).Count())
             Class_Document.SupprimerTitreEtRempalcer(New DevExpress.XtraEditors.ProgressBarControl, rich.Document, New Opt With {.PreserveOriginalNumbering = True})
             Dim textes = rich.Document.Paragraphs.Select(Function(p) rich.Document.GetText(p.Range)).ToArray()
             Assert.Equal({"1", "1.1", "1.1.1", "1.2", "2", "2.1", "sans", "a)", "I.", "b)", "a)", "texte"}, textes.Select(Function(t) t.Split(vbTab(0))(0)).ToArray())

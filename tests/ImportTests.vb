@@ -114,6 +114,55 @@ Public Class ImportTests
         Directory.Delete(dossier, True)
     End Sub
 
+    ' Job 7: the list numbers become text before a page is left out, so the titles after that page keep their numbers.
+    <Fact>
+    Public Sub Main_NumerosDeListeGardesApresLaPageEnlevee()
+        Dim docx = DocumentTests.CreerDocx(DocumentTests.Para("Préambule", "Heading1") & "<w:p><w:r><w:br w:type=""page""/></w:r></w:p>" & DocumentTests.Para("Gros oeuvre", "Heading1") &
+                                           DocumentTests.Para("Fondations.") & DocumentTests.Para("Murs", "Heading2") & DocumentTests.Para("Second oeuvre", "Heading1"))
+        Dim mddx = Path.ChangeExtension(docx, ".mddx"), traites As New HashSet(Of Form)
+        Dim minuterie As New Timer With {.Interval = 100}
+        AddHandler minuterie.Tick,
+            Sub()
+                For Each f In Application.OpenForms.Cast(Of Form).Where(Function(x) x.Visible AndAlso traites.Add(x)).ToList()
+                    If f.Text = "Sélection du document à importer" Then
+                        f.BeginInvoke(Sub() Choisir(f, docx))
+                    ElseIf TypeOf f Is frm_SelectionDesPagesEnPdf Then
+                        f.BeginInvoke(Sub()
+                                          CType(Membre(f, "TileView1"), DevExpress.XtraGrid.Views.Tile.TileView).FocusedRowHandle = 0
+                                          CType(Membre(f, "Deselectionner"), DevExpress.XtraBars.BarItem).PerformClick()
+                                          CType(Membre(f, "btn_terminer"), Button).PerformClick()
+                                      End Sub)
+                    ElseIf TypeOf f Is frm_CorrecteurDocxEtRtf Then
+                        f.BeginInvoke(Sub() CType(Membre(f, "btn_terminer"), DevExpress.XtraBars.BarItem).PerformClick())
+                    ElseIf f.GetType().Name = "MessageBoxForm" Then
+                        f.DialogResult = If(Enfants(f).OfType(Of Button).Any(Function(b) b.Text.Replace("&", "") = "Yes"), DialogResult.Yes, DialogResult.OK)
+                    ElseIf Enfants(f).OfType(Of Button).Any(Function(b) b.Text.Replace("&", "") = "Save") Then
+                        f.BeginInvoke(Sub() Choisir(f, mddx))
+                    Else
+                        traites.Remove(f)
+                    End If
+                Next
+            End Sub
+        minuterie.Start()
+        Try
+            GetType(Class_Article).Assembly.GetType("ImportDescriptifWord.Main").GetMethod("Main").Invoke(Nothing, Nothing)
+        Finally
+            minuterie.Dispose()
+        End Try
+        Dim titres As New List(Of String)
+        Using cnx As New SqliteConnection("Data Source=" & mddx), cmd As New SqliteCommand("SELECT EnTete FROM Articles WHERE ID > 2 ORDER BY ID", cnx)
+            cnx.Open()
+            Using r = cmd.ExecuteReader()
+                While r.Read()
+                    titres.Add(r.GetString(0))
+                End While
+            End Using
+        End Using
+        Assert.Equal({"2", "2.1", "3"}, titres)
+        File.Delete(docx)
+        File.Delete(mddx)
+    End Sub
+
     Private Shared Function Lancer(exe As String, args As String) As Process
         Return Process.Start(New ProcessStartInfo(exe, args) With {.UseShellExecute = False, .RedirectStandardOutput = True})
     End Function

@@ -116,7 +116,7 @@ Public Class LayoutTests
             Dim doc = control.Document
             Dim texts = doc.Paragraphs.Select(Function(p) doc.GetText(p.Range)).ToList()
             Assert.Equal({"Titre été", "Gras rouge coût 5€", "1" & ChrW(12) & "Suite", "A", "B", "Fin"}, texts)
-            Assert.True(doc.Paragraphs(0).ListIndex > 0)
+            Assert.True(doc.Paragraphs(0).ListIndex >= 0)
             Assert.Equal("1." & vbTab & "Titre été", doc.GetText(doc.Paragraphs(0).Range, New API.Native.Implementation.TextFragmentOptions With {.PreserveOriginalNumbering = True}))
             Assert.Equal(1, doc.Fields.Count)
             Assert.Equal("coût", doc.GetText(doc.Bookmarks(0).Range))
