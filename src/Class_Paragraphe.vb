@@ -77,7 +77,8 @@ Public Class Class_Paragraphe
     ''' <summary>
     ''' Removes the leading zeros from each number of a heading. For example, "01.02" gives "1.2",
     ''' while "10.5" is unchanged because zeros are dropped only at the start or right after a
-    ''' point. Titre is only read. An empty or all-zero title returns "0".
+    ''' point, and only when a digit follows: "1.0.2" keeps its zero part. Titre is only read. An
+    ''' empty or all-zero title returns "0".
     ''' </summary>
     Public Shared Function FiltrerTitreParagraphe(ByRef Titre As String)
         Dim beginWithPoint As Boolean = True
@@ -89,7 +90,7 @@ Public Class Class_Paragraphe
             If Titre(i) = "." AndAlso i + 1 < Titre.Length - 1 AndAlso Titre(i + 1) = "0" Then
                 beginWithPoint = True
                 newTitle = newTitle & Titre(i)
-            ElseIf beginWithPoint AndAlso Titre(i) = "0" Then
+            ElseIf beginWithPoint AndAlso Titre(i) = "0" AndAlso i + 1 < Titre.Length AndAlso Char.IsDigit(Titre(i + 1)) Then
             Else
                 newTitle = newTitle & Titre(i)
                 beginWithPoint = False

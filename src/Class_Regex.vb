@@ -117,7 +117,7 @@ Public Class Class_Regex
     Public Shared Function ConvertirStringRegex(ByVal Texte As String)
         Dim NewText As String = ""
         For Each Carac In Texte
-            If Regex.IsMatch(Carac, "[A-Za-z0-9]") Then
+            If Regex.IsMatch(Carac, "\w") Then
                 NewText = NewText & Carac
             ElseIf Carac = " " Then
                 NewText = NewText & "\s*"
@@ -162,13 +162,13 @@ Public Class Class_Regex
                 Dim Index As Integer
                 If Parametres.Lire_Prefixes AndAlso Parametres.ListPrefixes.Count > 0 Then
                     Regex_pret_Titre = Regex_pret_Titre & "((?<=^\s*)|(?<=^\s*("
-                    Regex_pret_Titre_Recupere_Elements_avant_chiffre = Regex_pret_Titre_Recupere_Elements_avant_chiffre & "((?<=^\s*)|(?<=^\s)*("
+                    Regex_pret_Titre_Recupere_Elements_avant_chiffre = Regex_pret_Titre_Recupere_Elements_avant_chiffre & "((?<=^\s*)|(?<=^\s*)("
                     For Index = 0 To Parametres.ListPrefixes.Count - 2 Step 1
                         Regex_pret_Titre = Regex_pret_Titre + ConvertirStringRegex((Parametres.ListPrefixes.Item(Index))) + "|"
                         Regex_pret_Titre_Recupere_Elements_avant_chiffre = Regex_pret_Titre_Recupere_Elements_avant_chiffre + ConvertirStringRegex((Parametres.ListPrefixes.Item(Index))) + "|"
                     Next
-                    Regex_pret_Titre = Regex_pret_Titre & Parametres.ListPrefixes.Last & ")\s*))((\d+("
-                    Regex_pret_Titre_Recupere_Elements_avant_chiffre = Regex_pret_Titre_Recupere_Elements_avant_chiffre & Parametres.ListPrefixes.Last & ")\s*)((\d+("
+                    Regex_pret_Titre = Regex_pret_Titre & ConvertirStringRegex(Parametres.ListPrefixes.Last) & ")\s*))((\d+("
+                    Regex_pret_Titre_Recupere_Elements_avant_chiffre = Regex_pret_Titre_Recupere_Elements_avant_chiffre & ConvertirStringRegex(Parametres.ListPrefixes.Last) & ")\s*)((\d+("
                 Else
                     Regex_pret_Titre = Regex_pret_Titre & "(?<=^\s*)((\d+("
                     Regex_pret_Titre_Recupere_Elements_avant_chiffre = Regex_pret_Titre_Recupere_Elements_avant_chiffre & "(?<=^\s*)((\d+("
@@ -200,13 +200,13 @@ Public Class Class_Regex
 
                 If Parametres.Lire_Prefixes AndAlso Parametres.ListPrefixes.Count > 0 Then
                     Regex_pret_Titre_avant = Regex_pret_Titre_avant & "((?<=^\s*)|(?<=^\s*("
-                    Regex_pret_Titre_avant_recup_chiffre_uniquement = Regex_pret_Titre_avant_recup_chiffre_uniquement & "((?<=^\s*)|(?<=^\s)*("
+                    Regex_pret_Titre_avant_recup_chiffre_uniquement = Regex_pret_Titre_avant_recup_chiffre_uniquement & "((?<=^\s*)|(?<=^\s*)("
                     For Index = 0 To Parametres.ListPrefixes.Count - 2 Step 1
                         Regex_pret_Titre_avant = Regex_pret_Titre_avant + ConvertirStringRegex((Parametres.ListPrefixes.Item(Index))) + "|"
                         Regex_pret_Titre_avant_recup_chiffre_uniquement = Regex_pret_Titre_avant_recup_chiffre_uniquement + ConvertirStringRegex((Parametres.ListPrefixes.Item(Index))) + "|"
                     Next
-                    Regex_pret_Titre_avant = Regex_pret_Titre_avant & Parametres.ListPrefixes.Last & ")\s*))\d+(\s*((" & EnsembleSeparateurs & ")\s*)?\d+)*"
-                    Regex_pret_Titre_avant_recup_chiffre_uniquement = Regex_pret_Titre_avant_recup_chiffre_uniquement & Parametres.ListPrefixes.Last & ")\s*)\d+(\s*((" & EnsembleSeparateurs & ")\s*)?\d+)*"
+                    Regex_pret_Titre_avant = Regex_pret_Titre_avant & ConvertirStringRegex(Parametres.ListPrefixes.Last) & ")\s*))\d+(\s*((" & EnsembleSeparateurs & ")\s*)?\d+)*"
+                    Regex_pret_Titre_avant_recup_chiffre_uniquement = Regex_pret_Titre_avant_recup_chiffre_uniquement & ConvertirStringRegex(Parametres.ListPrefixes.Last) & ")\s*)\d+(\s*((" & EnsembleSeparateurs & ")\s*)?\d+)*"
                 Else
                     ' Separators between numbers are optional, so "1 2" matches just like "1.2".
                     Regex_pret_Titre_avant = Regex_pret_Titre_avant & "(?<=^\s*)\d+(\s*((" & EnsembleSeparateurs & ")\s*)?\d+)*"
@@ -226,8 +226,8 @@ Public Class Class_Regex
     End Sub
 
     ''' <summary>
-    ''' Matches only the prefix, and only when a number chain follows. The lookahead keeps the
-    ''' digits out of the match, and the digits must start exactly where the prefix match ends.
+    ''' Matches only the prefix, and only when a number chain follows it, after optional whitespace
+    ''' as in the title patterns. The lookahead keeps the digits out of the match.
     ''' </summary>
     Private Sub SetLecteurPrefixe()
         If Me.Parametres.ListSeparateur.Count > 0 Then
@@ -237,11 +237,11 @@ Public Class Class_Regex
                 For Indexlist As Integer = 0 To Parametres.ListPrefixes.Count - 2 Step 1
                     Regex_Saveur_prefixe = Regex_Saveur_prefixe + ConvertirStringRegex(Parametres.ListPrefixes.Item(Indexlist)) + "|"
                 Next
-                Regex_Saveur_prefixe = Regex_Saveur_prefixe & Parametres.ListPrefixes.Last & ")(?=\d+(\s*(("
+                Regex_Saveur_prefixe = Regex_Saveur_prefixe & ConvertirStringRegex(Parametres.ListPrefixes.Last) & ")(?=\s*\d+(\s*(("
                 For Indexlist As Integer = 0 To Parametres.ListSeparateur.Count - 2 Step 1
                     Regex_Saveur_prefixe = Regex_Saveur_prefixe & "\" & Parametres.ListSeparateur.Item(Indexlist) & "|"
                 Next
-                Regex_Saveur_prefixe = Regex_Saveur_prefixe & "\" & Parametres.ListSeparateur.Last & ")\s*)?\d+))*"
+                Regex_Saveur_prefixe = Regex_Saveur_prefixe & "\" & Parametres.ListSeparateur.Last & ")\s*)?\d+)*)"
                 If Parametres.Lire_casse Then
                     RegexSavoirPresencePrefixe = New Regex(Regex_Saveur_prefixe, RegexOptions.IgnoreCase)
                 Else
@@ -258,7 +258,7 @@ Public Class Class_Regex
     ''' <summary>
     ''' Separators become an escaped alternation, so "." and "-" give "\.|\-". Suffixes are joined
     ''' raw, so "bis" and "ter" give "bis|ter". The suffix set stays empty when Lire_Suffixes is
-    ''' False.
+    ''' False or no suffix is set.
     ''' </summary>
     Private Sub SetEnsembleSetRegex()
         Me.m_ensenble_pret_regex_separateurs = ""
@@ -269,7 +269,7 @@ Public Class Class_Regex
         ' at least one separator.
         Me.m_ensenble_pret_regex_separateurs += "\" & Me.Parametres.ListSeparateur.Last
         Me.m_ensemble_suffixe_regex = ""
-        If Parametres.Lire_Suffixes Then
+        If Parametres.Lire_Suffixes AndAlso Parametres.ListSuffixes.Count > 0 Then
             For i As Integer = 0 To Parametres.ListSuffixes.Count - 2 Step 1
                 Me.m_ensemble_suffixe_regex += Parametres.ListSuffixes.Item(i) & "|"
             Next

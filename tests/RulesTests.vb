@@ -26,6 +26,17 @@ Public Class RulesTests
         Assert.Equal("Lot n° 3.1", r.RegexRecupererToutTitre.Match("Lot n° 3.1 Gros oeuvre").Value)
         Assert.Equal("Lots", r.RegexSavoirPresencePrefixe.Match("Lots 2 Charpente").Value)
         Assert.False(r.RegexSavoirPresencePrefixe.IsMatch("2 Charpente"))
+        ' A prefix counts only at the start of a line and before a number.
+        Assert.False(r.RegexSavoirPresencePrefixe.IsMatch("Lots de finition"))
+        Assert.False(r.RegexRecupererToutTitre.IsMatch("Voir Lot 3 Charpente"))
+        ' Every prefix, the last one too, is read as plain text, accents included.
+        Dim p = Parametres()
+        p.ListPrefixes.Clear()
+        p.ListPrefixes.AddRange({"Numéro", "Art."})
+        Dim art As New Class_Regex(p)
+        Assert.Equal("Numéro", art.RegexSavoirPresencePrefixe.Match("Numéro 4 Sols").Value)
+        Assert.Equal("2", art.RegexTestTitre.Match("Art. 2 Murs").Value)
+        Assert.False(art.RegexTestTitre.IsMatch("Arts 2 Murs"))
         ' Prefixes off: a prefixed line is no title.
         Dim sans As New Class_Regex(Parametres(prefixes:=False))
         Assert.False(sans.RegexTestTitre.IsMatch("Lot 3.1 Gros oeuvre"))
@@ -40,6 +51,11 @@ Public Class RulesTests
         Assert.Equal("1.2B", r.RegexTestTitre.Match("1.2B Cloisons").Value)
         Assert.Equal("1.2", r.RegexTestTitre.Match("1.2B").Value)
         Assert.Equal("Lot 2A.1", r.RegexRecupererToutTitre.Match("Lot 2A.1 Murs").Value)
+        Assert.False(r.RegexRecupererToutTitre.IsMatch("Voir Lot 3 Murs"))
+        ' Suffixes read but none set: titles are read without them.
+        Dim p = Parametres(suffixes:=True)
+        p.ListSuffixes.Clear()
+        Assert.Equal("1.2", New Class_Regex(p).RegexTestTitre.Match("1.2 Cloisons").Value)
     End Sub
 
     <Theory>
@@ -68,6 +84,8 @@ Public Class RulesTests
     <InlineData("10.5", "10.5")>
     <InlineData("1.0", "1.0")>
     <InlineData("00", "0")>
+    <InlineData("0.5", "0.5")>
+    <InlineData("1.00.2", "1.0.2")>
     Public Sub FiltrerTitreParagraphe_EnleveLesZerosDeTete(titre As String, attendu As String)
         Assert.Equal(attendu, Class_Paragraphe.FiltrerTitreParagraphe(titre))
     End Sub
