@@ -248,7 +248,7 @@ Public Class Class_Corpus
     End Sub
 
     ''' <summary>
-    ''' Disposing the Corpus also disposes its Class_Paragraphe, so that paragraph can't be used
+    ''' Disposing the Corpus also disposes its Class_Paragraphe, if any, so that paragraph can't be used
     ''' through other references afterwards. Once disposedValue is set, later calls do nothing.
     ''' </summary>
     Protected Overridable Sub Dispose(disposing As Boolean)
@@ -259,7 +259,7 @@ Public Class Class_Corpus
             Me.m_EnTete = Nothing
             Me.m_desciption = Nothing
             Me.m_localisation = Nothing
-            Me.m_paragraphe.Dispose()
+            If Me.m_paragraphe IsNot Nothing Then Me.m_paragraphe.Dispose()
         End If
         Me.disposedValue = True
     End Sub

@@ -155,7 +155,10 @@ Public Class Class_Document
                     ' field present at the start, and the Count test stops early if a deletion
                     ' removed more than one field. Deleting the range of a field removes its
                     ' result text as well.
-                    CType(DocumentRichEdit, DevExpress.XtraRichEdit.API.Native.SubDocument).Range.BeginUpdateDocument().Delete(CType(DocumentRichEdit, DevExpress.XtraRichEdit.API.Native.SubDocument).Fields.Last.Range)
+                    Dim PlageDocument As DevExpress.XtraRichEdit.API.Native.DocumentRange = CType(DocumentRichEdit, DevExpress.XtraRichEdit.API.Native.SubDocument).Range
+                    Dim SousDocument As DevExpress.XtraRichEdit.API.Native.SubDocument = PlageDocument.BeginUpdateDocument()
+                    SousDocument.Delete(CType(DocumentRichEdit, DevExpress.XtraRichEdit.API.Native.SubDocument).Fields.Last.Range)
+                    PlageDocument.EndUpdateDocument(SousDocument)
 
                 End If
 

@@ -82,7 +82,7 @@ Public Class Class_PdfThumb
     ''' </summary>
     Protected Overridable Sub Dispose(disposing As Boolean)
         If Not Me.disposedValue Then
-            Thumbnail.Dispose()
+            If Thumbnail IsNot Nothing Then Thumbnail.Dispose()
             PageNumber = Nothing
         End If
         Me.disposedValue = True

@@ -829,8 +829,8 @@ Public Class User_GestionnaireProbleme
         Cursor.Current = Cursors.WaitCursor
         Dim i As Integer = 1
         ' Walks back to the nearest Titre, TitreAncrer or TitreCorrige before the current
-        ' ambiguity. The walk stops only on such a paragraph.
-        Do While i > 0 AndAlso CType(Me.DocumentAtraitter.ListParagraphe(Me.DocumentAtraitter.List(Me.Position).ParagrapheIndex - i), Class_Paragraphe).Type <> Class_Paragraphe.TypePossibleParagraphe.Titre AndAlso CType(Me.DocumentAtraitter.ListParagraphe(Me.DocumentAtraitter.List(Me.Position).ParagrapheIndex - i), Class_Paragraphe).Type <> Class_Paragraphe.TypePossibleParagraphe.TitreAncrer AndAlso CType(Me.DocumentAtraitter.ListParagraphe(Me.DocumentAtraitter.List(Me.Position).ParagrapheIndex - i), Class_Paragraphe).Type <> Class_Paragraphe.TypePossibleParagraphe.TitreCorrige
+        ' ambiguity, or to the first paragraph when no such paragraph comes before it.
+        Do While Me.DocumentAtraitter.List(Me.Position).ParagrapheIndex - i > 0 AndAlso CType(Me.DocumentAtraitter.ListParagraphe(Me.DocumentAtraitter.List(Me.Position).ParagrapheIndex - i), Class_Paragraphe).Type <> Class_Paragraphe.TypePossibleParagraphe.Titre AndAlso CType(Me.DocumentAtraitter.ListParagraphe(Me.DocumentAtraitter.List(Me.Position).ParagrapheIndex - i), Class_Paragraphe).Type <> Class_Paragraphe.TypePossibleParagraphe.TitreAncrer AndAlso CType(Me.DocumentAtraitter.ListParagraphe(Me.DocumentAtraitter.List(Me.Position).ParagrapheIndex - i), Class_Paragraphe).Type <> Class_Paragraphe.TypePossibleParagraphe.TitreCorrige
             i += 1
         Loop
         Correcteur.RichEditControl1.Document.CaretPosition = Me.DocumentAtraitter.ListParagraphe(Me.DocumentAtraitter.List(Me.Position).ParagrapheIndex - i).ParagrapheRange.End

@@ -746,6 +746,9 @@ Namespace DevExpress.XtraRichEdit.API.Native
         Public Function BeginUpdateDocument() As SubDocument
             Return S.Doc
         End Function
+        ' The model has no update state to close.
+        Public Sub EndUpdateDocument(document As SubDocument)
+        End Sub
     End Class
 
     Public Class Paragraph

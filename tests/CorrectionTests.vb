@@ -236,6 +236,18 @@ Public Class CorrectionTests
                End Sub)
     End Sub
 
+    ' The first title demoted, no title is left before the remaining ambiguity: going to the previous article
+    ' goes to the first paragraph.
+    <Fact>
+    Public Sub ArticlePrecedent_SansTitreAvant_VaAuPremierParagraphe()
+        Ouvrir(Sub(e)
+                   e.Clic("Btn_probleme_prov_pre")
+                   Assert.Equal({2}, e.doc.List.Select(Function(x) x.ParagrapheIndex).ToArray())
+                   e.Clic("btn_go_art_pre")
+                   Assert.Equal(e.Par(0).ParagrapheRange.End.ToInt, e.Caret())
+               End Sub, texte:={"1 Généralités", "1 Généralités", "1 Généralités"})
+    End Sub
+
     <Fact>
     Public Sub ModeEdition_Relire_Fermeture_EtTerminerAvecDoutes()
         Dim titres As BindingList(Of Class_Article) = Nothing

@@ -55,6 +55,9 @@ Public Class LayoutTests
         Assert.True(thumbs(2).Thumbnail.Width > thumbs(2).Thumbnail.Height)
         Dim b = CType(thumbs(0).Thumbnail, Bitmap)
         Assert.Contains(Enumerable.Range(0, b.Width * b.Height), Function(i) b.GetPixel(i Mod b.Width, i \ b.Width).R < 128)
+        ' A thumbnail not drawn yet is disposed as well.
+        Dim vide As New Class_PdfThumb
+        vide.Dispose()
         Dim pdf As String = Path.Combine(Application.StartupPath, "Document_PDF.pdf")
         Dim info As String = Run("pdfinfo", "-f 1 -l 4 """ & pdf & """")
         Assert.Contains("TALSAVAN", info)

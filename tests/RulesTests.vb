@@ -100,6 +100,8 @@ Public Class RulesTests
         c.DefinirTitre(r.RegexTestTitre, r.RegexRecupererToutTitre, r.EnsembleSeparateurs, texte)
         Assert.Equal(attendu, c.EnTete)
         Assert.Equal(texte, c.CorpsEntier)
+        ' A corpus built from its ID alone, with no paragraph, is disposed as well.
+        c.Dispose()
     End Sub
 
     Private Shared Function Corpus(ParamArray titres As String()) As List(Of Class_Corpus)
