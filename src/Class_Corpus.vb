@@ -222,7 +222,7 @@ Public Class Class_Corpus
     ''' Permet de retournner le Corpus associé à un paragraphe précis donné sous forme de liste (List(Of Class_Corpus))
     ''' </summary>
     Public Shared Function GetCorpus(ByVal Par As Class_Paragraphe, ByVal ListCorpus As List(Of Class_Corpus)) As Class_Corpus
-        If Par.Type <> Class_Paragraphe.TypePossibleParagraphe.Titre OrElse Par.Type <> Class_Paragraphe.TypePossibleParagraphe.TitreAncrer OrElse Par.Type <> Class_Paragraphe.TypePossibleParagraphe.TitreCorrige Then
+        If Par.Type = Class_Paragraphe.TypePossibleParagraphe.Titre OrElse Par.Type = Class_Paragraphe.TypePossibleParagraphe.TitreAncrer OrElse Par.Type = Class_Paragraphe.TypePossibleParagraphe.TitreCorrige Then
             Dim Index As Integer = 0
             ' The scan stops at the first corpus past Par, so ListCorpus must be sorted by
             ' ascending ParagrapheIndex. Otherwise a later match is never reached and Nothing is

@@ -814,7 +814,7 @@ Public Class Class_Document
         ' Recupérer les paragraphes concernées 
         Dim Listeparagraphes As New BindingList(Of Class_Paragraphe)
 
-        ' An exception in this block ends the re-check with no message. Paragraphs already
+        ' An exception in this block ends the re-check with an error message. Paragraphs already
         ' processed keep their new Type, and the errors found so far are not added to List.
         Try
 
@@ -1092,7 +1092,7 @@ Public Class Class_Document
 
 
         Catch ex As Exception
-
+            Fonctions.MessageErreur(ex.Message, "Class_Document", Reflection.MethodBase.GetCurrentMethod.Name, MessageBoxIcon.Error, Nothing)
         End Try
 
     End Sub
@@ -1315,7 +1315,7 @@ Public Class Class_Document
 
                         If Regerx_Test_Suffixe.IsMatch(titreSuffFinal) AndAlso Regerx_Test_Suffixe.IsMatch(Suffixe_Actuel) Then
                             ' si le parent act = aux =  prec
-                            If Class_Regex.Regex_Savoir_Chiffres_Debut.Match(titreactTemp).ToString = Class_Regex.Regex_Savoir_Chiffres_Debut.Match(Suffixe_Actuel).ToString Then
+                            If Class_Regex.Regex_Savoir_Chiffres_Debut.Match(titreSuffFinal).ToString = Class_Regex.Regex_Savoir_Chiffres_Debut.Match(Suffixe_Actuel).ToString Then
 
                                 Terminer = PassageSuffixeValide(Regerx_Test_Suffixe.Match(titreSuffFinal).ToString(), Regerx_Test_Suffixe.Match(Suffixe_Actuel).ToString())
                             Else

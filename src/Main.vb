@@ -233,7 +233,7 @@ Module Main
                         ' {2, 5}, page 2 is removed first and 5 becomes 4.
                         Do Until ListPages.Count = 0
 
-                            frm_Chargement.c_ProgressBarControl1.EditValue += 100 / ListPages.Count - 1
+                            frm_Chargement.c_ProgressBarControl1.EditValue += (100 - frm_Chargement.c_ProgressBarControl1.EditValue) / ListPages.Count
 
                             Dim nombre As Integer
                             nombre = ListPages(0)
@@ -323,9 +323,11 @@ Module Main
                 Else
                     ' With no main form, a TopMost owner keeps the question above other windows.
                     ' Only Yes ends the program, and No shows the save dialog again.
-                    If MessageBox.Show(New Form() With {.TopMost = True}, "Êtes-vous certains de vouloir arrêter l'importation?", "Fermer", MessageBoxButtons.YesNo, MessageBoxIcon.Question) = DialogResult.Yes Then
-                        End
-                    End If
+                    Using Proprietaire As New Form() With {.TopMost = True}
+                        If MessageBox.Show(Proprietaire, "Êtes-vous certains de vouloir arrêter l'importation?", "Fermer", MessageBoxButtons.YesNo, MessageBoxIcon.Question) = DialogResult.Yes Then
+                            End
+                        End If
+                    End Using
                 End If
             Loop Until ImportOk
 

@@ -782,6 +782,7 @@ Public Class User_GestionnaireProbleme
                 .TopMost = True
             }
             MessageBox.Show(box, "Fin du mode de modifications et relecture effectuée", "Message", MessageBoxButtons.OK, MessageBoxIcon.Information)
+            box.Dispose()
             Correcteur.TreeList2.ExpandAll()
 
         Catch ex As Exception

@@ -235,8 +235,11 @@ Public Class frm_CorrecteurDocxEtRtf
                 OrElse Paragraphe_cible.Type = Class_Paragraphe.TypePossibleParagraphe.TitreAncrer _
                 OrElse Paragraphe_cible.ParagrapheIndex - 1 < 0
 
-            ' The loop also stops at index 0, and in that case nothing is expanded or focused.
-            If Paragraphe_cible.ParagrapheIndex - 1 >= 0 Then
+            ' The loop also stops at index 0, and when that paragraph is no title nothing is expanded
+            ' or focused.
+            If Paragraphe_cible.Type = Class_Paragraphe.TypePossibleParagraphe.Titre _
+                OrElse Paragraphe_cible.Type = Class_Paragraphe.TypePossibleParagraphe.TitreCorrige _
+                OrElse Paragraphe_cible.Type = Class_Paragraphe.TypePossibleParagraphe.TitreAncrer Then
 
                 Dim listCorpusEnVectId As List(Of Integer)
 
@@ -461,13 +464,15 @@ Public Class frm_CorrecteurDocxEtRtf
             ' unlocked while navigation, the tree and Terminer are disabled, so the relire button
             ' is the remaining way forward.
             If e.KeyCode = Keys.O AndAlso e.Alt Then
-                MessageBox.Show(New Form() With {
+                Using Proprietaire As New Form() With {
                     .TopMost = True
-                    },
+                    }
+                    MessageBox.Show(Proprietaire,
                     "Mode de modification activé ! À vos risques et périls ",
                     "Message",
                     MessageBoxButtons.OK,
                     MessageBoxIcon.Warning)
+                End Using
                 RichEditControl1.ReadOnly = False
 
                 Usr_GestionnaireProbleme1.relire.Visible = True

@@ -279,6 +279,7 @@ Public Class frm_Options
         If Dialog_folder.ShowDialog() = DialogResult.OK Then
             texte_chemin_sauvegarde.Text = Dialog_folder.SelectedPath
         End If
+        Dialog_folder.Dispose()
 
     End Sub
 

@@ -316,10 +316,10 @@ Public Class frm_SelectionDesPagesEnPdf
         Deselectionner.Enabled = False
         Selectionner.Enabled = True
 
-        If (ListSupprimer.Count = 0) Then
-            ToutSelectionner.Enabled = False
+        ToutSelectionner.Enabled = True
+        If (ListSupprimer.Count = TileView1.DataRowCount) Then
+            ToutDeselectionner.Enabled = False
         End If
-        ToutDeselectionner.Enabled = True
     End Sub
 
     ' Permet de modifier les boutons (sélection/désélection) des cases avec la ligne courante en fonction de la case
