@@ -31,6 +31,43 @@ Public Class ImportTests
         tous.OfType(Of Button).First(Function(b) {"Open", "Save"}.Contains(b.Text.Replace("&", ""))).PerformClick()
     End Sub
 
+    ' Runs Main as a user starts it. Each window it shows goes once to repondre, which answers it and returns True,
+    ' or returns False: then the correction screen is ended with Terminer, a message box answered Yes (or OK),
+    ' and any other window offered again. Each answer is posted, so that the timer is free again while the
+    ' window it opens runs its own loop.
+    Private Shared Sub LancerMain(repondre As Func(Of Form, Boolean))
+        Dim traites As New HashSet(Of Form)
+        Dim minuterie As New Timer With {.Interval = 100}
+        AddHandler minuterie.Tick,
+            Sub()
+                For Each f In Application.OpenForms.Cast(Of Form).Where(Function(x) x.Visible AndAlso traites.Add(x)).ToList()
+                    If repondre(f) Then
+                    ElseIf TypeOf f Is frm_CorrecteurDocxEtRtf Then
+                        f.BeginInvoke(Sub() CType(Membre(f, "btn_terminer"), DevExpress.XtraBars.BarItem).PerformClick())
+                    ElseIf f.GetType().Name = "MessageBoxForm" Then
+                        f.DialogResult = If(Enfants(f).OfType(Of Button).Any(Function(b) b.Text.Replace("&", "") = "Yes"), DialogResult.Yes, DialogResult.OK)
+                    Else
+                        traites.Remove(f)
+                    End If
+                Next
+            End Sub
+        minuterie.Start()
+        Try
+            GetType(Class_Article).Assembly.GetType("ImportDescriptifWord.Main").GetMethod("Main").Invoke(Nothing, Nothing)
+        Finally
+            minuterie.Dispose()
+        End Try
+    End Sub
+
+    ' In the page selection: the page of the row given is left out, then Terminer.
+    Private Shared Sub LaisserPage(f As Form, ligne As Integer)
+        f.BeginInvoke(Sub()
+                          CType(Membre(f, "TileView1"), DevExpress.XtraGrid.Views.Tile.TileView).FocusedRowHandle = ligne
+                          CType(Membre(f, "Deselectionner"), DevExpress.XtraBars.BarItem).PerformClick()
+                          CType(Membre(f, "btn_terminer"), Button).PerformClick()
+                      End Sub)
+    End Sub
+
     <Fact>
     Public Sub Main_ImporteLeDocumentDansUnFichierMddx()
         Dim dossier = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString())
@@ -43,49 +80,31 @@ Public Class ImportTests
         File.Copy(docx, brouillon)
         ' The target exists and is held open, as by another program, until the third try.
         Dim verrou As New FileStream(Path.Combine(dossier, "Affaire.mddx"), FileMode.Create, FileAccess.ReadWrite, FileShare.None)
-        Dim vus As New List(Of String), sauvegardes = 0, traites As New HashSet(Of Form), ouvertures = 0, selections = 0, bouton_actif = True, nom_propose = ""
-        ' Each answer is posted, so that the timer is free again while the window it opens runs its own loop.
-        Dim minuterie As New Timer With {.Interval = 100}
-        AddHandler minuterie.Tick,
-            Sub()
-                For Each f In Application.OpenForms.Cast(Of Form).Where(Function(x) x.Visible AndAlso traites.Add(x)).ToList()
-                    If f.Text = "Sélection du document à importer" Then
-                        ouvertures += 1
-                        Dim choix = If(ouvertures = 1, brouillon, docx)
-                        f.BeginInvoke(Sub() Choisir(f, choix))
-                    ElseIf TypeOf f Is frm_SelectionDesPagesEnPdf AndAlso selections < 2 Then
-                        selections += 1
-                        Dim bouton = If(selections = 1, "ChangerFichier", "btn_supp_formatting")
-                        f.BeginInvoke(Sub() CType(Membre(f, bouton), DevExpress.XtraBars.BarItem).PerformClick())
-                    ElseIf TypeOf f Is frm_SelectionDesPagesEnPdf Then
-                        bouton_actif = CType(Membre(f, "btn_supp_formatting"), DevExpress.XtraBars.BarItem).Enabled
-                        f.BeginInvoke(Sub()
-                                          CType(Membre(f, "TileView1"), DevExpress.XtraGrid.Views.Tile.TileView).FocusedRowHandle = 1
-                                          CType(Membre(f, "Deselectionner"), DevExpress.XtraBars.BarItem).PerformClick()
-                                          CType(Membre(f, "btn_terminer"), Button).PerformClick()
-                                      End Sub)
-                    ElseIf TypeOf f Is frm_CorrecteurDocxEtRtf Then
-                        f.BeginInvoke(Sub() CType(Membre(f, "btn_terminer"), DevExpress.XtraBars.BarItem).PerformClick())
-                    ElseIf f.GetType().Name = "MessageBoxForm" Then
-                        vus.Add(CStr(f.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(f)))
-                        f.DialogResult = If(Enfants(f).OfType(Of Button).Any(Function(b) b.Text.Replace("&", "") = "Yes"), DialogResult.Yes, DialogResult.OK)
-                    ElseIf Enfants(f).OfType(Of Button).Any(Function(b) b.Text.Replace("&", "") = "Save") Then
-                        sauvegardes += 1
-                        If sauvegardes = 1 Then nom_propose = Enfants(f).OfType(Of ComboBox).First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text
-                        If sauvegardes = 3 Then verrou.Dispose()
-                        Dim nom = If(sauvegardes = 1, "Affaire.txt", "Affaire.mddx")
-                        f.BeginInvoke(Sub() Choisir(f, Path.Combine(dossier, nom)))
-                    Else
-                        traites.Remove(f)
-                    End If
-                Next
-            End Sub
-        minuterie.Start()
-        Try
-            GetType(Class_Article).Assembly.GetType("ImportDescriptifWord.Main").GetMethod("Main").Invoke(Nothing, Nothing)
-        Finally
-            minuterie.Dispose()
-        End Try
+        Dim vus As New List(Of String), sauvegardes = 0, ouvertures = 0, selections = 0, bouton_actif = True, nom_propose = ""
+        LancerMain(Function(f)
+                       If f.Text = "Sélection du document à importer" Then
+                           ouvertures += 1
+                           Dim choix = If(ouvertures = 1, brouillon, docx)
+                           f.BeginInvoke(Sub() Choisir(f, choix))
+                       ElseIf TypeOf f Is frm_SelectionDesPagesEnPdf AndAlso selections < 2 Then
+                           selections += 1
+                           Dim bouton = If(selections = 1, "ChangerFichier", "btn_supp_formatting")
+                           f.BeginInvoke(Sub() CType(Membre(f, bouton), DevExpress.XtraBars.BarItem).PerformClick())
+                       ElseIf TypeOf f Is frm_SelectionDesPagesEnPdf Then
+                           bouton_actif = CType(Membre(f, "btn_supp_formatting"), DevExpress.XtraBars.BarItem).Enabled
+                           LaisserPage(f, 1)
+                       ElseIf Enfants(f).OfType(Of Button).Any(Function(b) b.Text.Replace("&", "") = "Save") Then
+                           sauvegardes += 1
+                           If sauvegardes = 1 Then nom_propose = Enfants(f).OfType(Of ComboBox).First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text
+                           If sauvegardes = 3 Then verrou.Dispose()
+                           Dim nom = If(sauvegardes = 1, "Affaire.txt", "Affaire.mddx")
+                           f.BeginInvoke(Sub() Choisir(f, Path.Combine(dossier, nom)))
+                       Else
+                           If f.GetType().Name = "MessageBoxForm" Then vus.Add(CStr(f.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(f)))
+                           Return False
+                       End If
+                       Return True
+                   End Function)
 
         Assert.False(bouton_actif)
         Assert.Equal("Descriptif.mddx", nom_propose)
@@ -119,36 +138,19 @@ Public Class ImportTests
     Public Sub Main_NumerosDeListeGardesApresLaPageEnlevee()
         Dim docx = DocumentTests.CreerDocx(DocumentTests.Para("Préambule", "Heading1") & "<w:p><w:r><w:br w:type=""page""/></w:r></w:p>" & DocumentTests.Para("Gros oeuvre", "Heading1") &
                                            DocumentTests.Para("Fondations.") & DocumentTests.Para("Murs", "Heading2") & DocumentTests.Para("Second oeuvre", "Heading1"))
-        Dim mddx = Path.ChangeExtension(docx, ".mddx"), traites As New HashSet(Of Form)
-        Dim minuterie As New Timer With {.Interval = 100}
-        AddHandler minuterie.Tick,
-            Sub()
-                For Each f In Application.OpenForms.Cast(Of Form).Where(Function(x) x.Visible AndAlso traites.Add(x)).ToList()
-                    If f.Text = "Sélection du document à importer" Then
-                        f.BeginInvoke(Sub() Choisir(f, docx))
-                    ElseIf TypeOf f Is frm_SelectionDesPagesEnPdf Then
-                        f.BeginInvoke(Sub()
-                                          CType(Membre(f, "TileView1"), DevExpress.XtraGrid.Views.Tile.TileView).FocusedRowHandle = 0
-                                          CType(Membre(f, "Deselectionner"), DevExpress.XtraBars.BarItem).PerformClick()
-                                          CType(Membre(f, "btn_terminer"), Button).PerformClick()
-                                      End Sub)
-                    ElseIf TypeOf f Is frm_CorrecteurDocxEtRtf Then
-                        f.BeginInvoke(Sub() CType(Membre(f, "btn_terminer"), DevExpress.XtraBars.BarItem).PerformClick())
-                    ElseIf f.GetType().Name = "MessageBoxForm" Then
-                        f.DialogResult = If(Enfants(f).OfType(Of Button).Any(Function(b) b.Text.Replace("&", "") = "Yes"), DialogResult.Yes, DialogResult.OK)
-                    ElseIf Enfants(f).OfType(Of Button).Any(Function(b) b.Text.Replace("&", "") = "Save") Then
-                        f.BeginInvoke(Sub() Choisir(f, mddx))
-                    Else
-                        traites.Remove(f)
-                    End If
-                Next
-            End Sub
-        minuterie.Start()
-        Try
-            GetType(Class_Article).Assembly.GetType("ImportDescriptifWord.Main").GetMethod("Main").Invoke(Nothing, Nothing)
-        Finally
-            minuterie.Dispose()
-        End Try
+        Dim mddx = Path.ChangeExtension(docx, ".mddx")
+        LancerMain(Function(f)
+                       If f.Text = "Sélection du document à importer" Then
+                           f.BeginInvoke(Sub() Choisir(f, docx))
+                       ElseIf TypeOf f Is frm_SelectionDesPagesEnPdf Then
+                           LaisserPage(f, 0)
+                       ElseIf Enfants(f).OfType(Of Button).Any(Function(b) b.Text.Replace("&", "") = "Save") Then
+                           f.BeginInvoke(Sub() Choisir(f, mddx))
+                       Else
+                           Return False
+                       End If
+                       Return True
+                   End Function)
         Dim titres As New List(Of String)
         Using cnx As New SqliteConnection("Data Source=" & mddx), cmd As New SqliteCommand("SELECT EnTete FROM Articles WHERE ID > 2 ORDER BY ID", cnx)
             cnx.Open()
