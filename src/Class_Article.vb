@@ -128,7 +128,7 @@ Public Class Class_Article
         End If
         'Enlever les espaces
         TextTitre = System.Text.RegularExpressions.Regex.Replace(TextTitre, "\s", "")
-        EnTete = TextTitre.ToString
+        EnTete = TextTitre
         ' If nothing matches, the match length is 0 and Corps keeps the whole text.
         Corps = Text.Substring(RegexTestTitre_Recupere_Elements_Avant_Titre.Match(Text).ToString.Length)
     End Sub

@@ -147,14 +147,14 @@ Public Class Class_Corpus
         ' Whitespace is removed first, then every separator becomes ".", so EnTete always uses "."
         ' whatever the document used. With EnsembleSeparateurs "\-|\/", "1 - 2/3" gives "1.2.3".
         ' DefinirPere and GetPeres rely on this dot form.
-        Titre_defini = Regex.Replace(Regex.Replace(Titre_defini, "\s", ""), EnsembleSeparateurs, ".").ToString()
+        Titre_defini = Regex.Replace(Regex.Replace(Titre_defini, "\s", ""), EnsembleSeparateurs, ".")
         ' Only headers with a zero-padded part, such as "01.2" or "1.05", go through
         ' FiltrerTitreParagraphe.
         If Class_Regex.Regex_Forme_Zero_Nombre.IsMatch(Titre_defini) Then
             Titre_defini = Class_Paragraphe.FiltrerTitreParagraphe(Titre_defini)
         End If
 
-        Me.EnTete = Titre_defini.ToString()
+        Me.EnTete = Titre_defini
         Me.CorpsEntier = Text
     End Sub
 

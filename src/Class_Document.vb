@@ -38,7 +38,7 @@ Public Class Class_Document
         m_ListParagrpahe = ListParagraphe
         ' BookC is read once here; assigning DocumentRichEdit later leaves it on the bookmarks of
         ' the first document.
-        m_BookC = CType(m_doc, DevExpress.XtraRichEdit.API.Native.SubDocument).Bookmarks
+        m_BookC = m_doc.Bookmarks
         ' PreserveOriginalNumbering makes GetText include list numbering. This lets a heading
         ' numbered by a Word list still match RegexTestTitre.
         m_option = New DevExpress.XtraRichEdit.API.Native.Implementation.TextFragmentOptions With {.PreserveOriginalNumbering = True}
@@ -145,19 +145,19 @@ Public Class Class_Document
             ' Supprimer la numeration automatique qui est une sorte de Field
             ' Vérification : Si Nombre de fields dans le document est >0 then
 
-            For i As Integer = CType(DocumentRichEdit, DevExpress.XtraRichEdit.API.Native.SubDocument).Fields.Count - 1 To 0 Step -1
+            For i As Integer = DocumentRichEdit.Fields.Count - 1 To 0 Step -1
 
                 ' Mise à jour Liste de range Field 
 
-                If CType(DocumentRichEdit, DevExpress.XtraRichEdit.API.Native.SubDocument).Fields.Count > 0 Then
+                If DocumentRichEdit.Fields.Count > 0 Then
 
                     ' The loop only counts. Each pass deletes the last remaining field, once per
                     ' field present at the start, and the Count test stops early if a deletion
                     ' removed more than one field. Deleting the range of a field removes its
                     ' result text as well.
-                    Dim PlageDocument As DevExpress.XtraRichEdit.API.Native.DocumentRange = CType(DocumentRichEdit, DevExpress.XtraRichEdit.API.Native.SubDocument).Range
+                    Dim PlageDocument As DevExpress.XtraRichEdit.API.Native.DocumentRange = DocumentRichEdit.Range
                     Dim SousDocument As DevExpress.XtraRichEdit.API.Native.SubDocument = PlageDocument.BeginUpdateDocument()
-                    SousDocument.Delete(CType(DocumentRichEdit, DevExpress.XtraRichEdit.API.Native.SubDocument).Fields.Last.Range)
+                    SousDocument.Delete(DocumentRichEdit.Fields.Last.Range)
                     PlageDocument.EndUpdateDocument(SousDocument)
 
                 End If
@@ -177,11 +177,11 @@ Public Class Class_Document
 
 
         Try
-            While CType(DocumentRichEdit, DevExpress.XtraRichEdit.API.Native.SubDocument).Comments.Count > 0
+            While DocumentRichEdit.Comments.Count > 0
 
-                For Each comment As DevExpress.XtraRichEdit.API.Native.Comment In CType(DocumentRichEdit, DevExpress.XtraRichEdit.API.Native.SubDocument).Comments
+                For Each comment As DevExpress.XtraRichEdit.API.Native.Comment In DocumentRichEdit.Comments
 
-                    CType(DocumentRichEdit, DevExpress.XtraRichEdit.API.Native.SubDocument).Comments.Remove(comment)
+                    DocumentRichEdit.Comments.Remove(comment)
 
                     ' Removing a comment changes the collection being enumerated, so the For Each
                     ' is left after each removal and a fresh enumeration starts.
@@ -213,17 +213,17 @@ Public Class Class_Document
         Dim n As Integer = 0
         Dim IgnorerParagraph As Boolean = False
 
-        Dim DebutSuppression As DevExpress.XtraRichEdit.API.Native.DocumentPosition = CType(DocumentRichEdit, DevExpress.XtraRichEdit.API.Native.SubDocument).Paragraphs.Item(0).Range.Start
+        Dim DebutSuppression As DevExpress.XtraRichEdit.API.Native.DocumentPosition = DocumentRichEdit.Paragraphs.Item(0).Range.Start
 
         ' Test Si le premier parag existe
         While Continuer = False
 
             ' The last paragraph is never examined. If no title is found before it, n ends at
             ' Count - 1 and everything except the last paragraph is deleted.
-            If CType(DocumentRichEdit, DevExpress.XtraRichEdit.API.Native.SubDocument).Paragraphs.Count - 1 > n Then
+            If DocumentRichEdit.Paragraphs.Count - 1 > n Then
                 'On récupére le paragraphe le texte correspondant 
                 ' On extrait le texte de ce paragraphe 
-                Dim Paragrpahe As DevExpress.XtraRichEdit.API.Native.Paragraph = CType(DocumentRichEdit, DevExpress.XtraRichEdit.API.Native.SubDocument).Paragraphs.Item(n)
+                Dim Paragrpahe As DevExpress.XtraRichEdit.API.Native.Paragraph = DocumentRichEdit.Paragraphs.Item(n)
 
                 IgnorerParagraph = False
 
@@ -235,10 +235,10 @@ Public Class Class_Document
 
                 End If
 
-                If IgnorerParagraph = True OrElse Regex_Import.RegexTestTitre.IsMatch(CType(DocumentRichEdit, DevExpress.XtraRichEdit.API.Native.SubDocument).GetText(Paragrpahe.Range, OptionText)) = False Then
+                If IgnorerParagraph = True OrElse Regex_Import.RegexTestTitre.IsMatch(DocumentRichEdit.GetText(Paragrpahe.Range, OptionText)) = False Then
 
                     ' Avancer au suivant 
-                    CType(DocumentRichEdit, DevExpress.XtraRichEdit.API.Native.SubDocument).GetText(Paragrpahe.Range, OptionText)
+                    DocumentRichEdit.GetText(Paragrpahe.Range, OptionText)
                     n += 1
 
                 Else
@@ -261,10 +261,10 @@ Public Class Class_Document
         If n > 0 Then
 
             ' Recupérer Longueur à supprimer 
-            Dim TailleChaineASupp As Integer = CType(DocumentRichEdit, DevExpress.XtraRichEdit.API.Native.SubDocument).Paragraphs.Item(n).Range.Start.ToInt() - CType(DocumentRichEdit, DevExpress.XtraRichEdit.API.Native.SubDocument).Paragraphs.Item(0).Range.Start.ToInt()
+            Dim TailleChaineASupp As Integer = DocumentRichEdit.Paragraphs.Item(n).Range.Start.ToInt() - DocumentRichEdit.Paragraphs.Item(0).Range.Start.ToInt()
             ' Suppression de la range identifiée
 
-            CType(DocumentRichEdit, DevExpress.XtraRichEdit.API.Native.SubDocument).Delete(CType(DocumentRichEdit, DevExpress.XtraRichEdit.API.Native.SubDocument).CreateRange(DebutSuppression, TailleChaineASupp))
+            DocumentRichEdit.Delete(DocumentRichEdit.CreateRange(DebutSuppression, TailleChaineASupp))
 
         End If
 
@@ -281,11 +281,11 @@ Public Class Class_Document
         ' Ajouter paragraphe avec format heading dans une liste 
         Dim ParagrapheHeading As New BindingList(Of DevExpress.XtraRichEdit.API.Native.Paragraph)
         ' ajouter tout paragraphe avec un listeindex >=0 donc ici
-        For HP As Integer = CType(DocumentRichEdit, DevExpress.XtraRichEdit.API.Native.SubDocument).Paragraphs.Count - 1 To 0 Step -1
+        For HP As Integer = DocumentRichEdit.Paragraphs.Count - 1 To 0 Step -1
 
             ' Parcour de la table des paragraphes
-            If CType(DocumentRichEdit, DevExpress.XtraRichEdit.API.Native.SubDocument).Paragraphs.Item(HP).ListIndex >= 0 Then
-                ParagrapheHeading.Add(CType(DocumentRichEdit, DevExpress.XtraRichEdit.API.Native.SubDocument).Paragraphs.Item(HP))
+            If DocumentRichEdit.Paragraphs.Item(HP).ListIndex >= 0 Then
+                ParagrapheHeading.Add(DocumentRichEdit.Paragraphs.Item(HP))
             End If
 
         Next
@@ -308,17 +308,17 @@ Public Class Class_Document
 
                 If Paragraphe.ListIndex >= 0 Then
 
-                    PreviousParagraphText = CType(DocumentRichEdit, DevExpress.XtraRichEdit.API.Native.SubDocument).GetText(Paragraphe.Range, OptionText)
-                    CType(DocumentRichEdit, DevExpress.XtraRichEdit.API.Native.SubDocument).Paragraphs.RemoveNumberingFromParagraph(Paragraphe)
+                    PreviousParagraphText = DocumentRichEdit.GetText(Paragraphe.Range, OptionText)
+                    DocumentRichEdit.Paragraphs.RemoveNumberingFromParagraph(Paragraphe)
                     ' GetText keeps list numbering, so the text read before removal minus the text
                     ' read after it is the numbering prefix. The insert below writes that prefix
                     ' back as plain characters. Example: "3.2 Walls" before and "Walls" after
                     ' differ by 4 characters, so "3.2 " is inserted at the start of the paragraph.
                     ' If removal made the text longer, Substring throws and the Catch ends the
                     ' whole loop, leaving the remaining paragraphs numbered.
-                    ActuelParagrpahText = CType(DocumentRichEdit, DevExpress.XtraRichEdit.API.Native.SubDocument).GetText(Paragraphe.Range, OptionText)
+                    ActuelParagrpahText = DocumentRichEdit.GetText(Paragraphe.Range, OptionText)
                     'Suppression 
-                    CType(DocumentRichEdit, DevExpress.XtraRichEdit.API.Native.SubDocument).InsertText(Paragraphe.Range.Start, PreviousParagraphText.Substring(0, (PreviousParagraphText.Length - ActuelParagrpahText.Length)))
+                    DocumentRichEdit.InsertText(Paragraphe.Range.Start, PreviousParagraphText.Substring(0, (PreviousParagraphText.Length - ActuelParagrpahText.Length)))
 
 
                 End If
@@ -382,17 +382,17 @@ Public Class Class_Document
                 ' Table paragraphs are only marked, not deleted, so paragraph indexes stay valid
                 ' for the bookmarks. This first list keeps SupprimerSommaire from taking a table
                 ' paragraph as the first title.
-                For Each table As DevExpress.XtraRichEdit.API.Native.Implementation.NativeTable In CType(DocumentRichEdit, DevExpress.XtraRichEdit.API.Native.SubDocument).Tables.Get(CType(DocumentRichEdit, DevExpress.XtraRichEdit.API.Native.SubDocument).Range)
+                For Each table As DevExpress.XtraRichEdit.API.Native.Implementation.NativeTable In DocumentRichEdit.Tables.Get(DocumentRichEdit.Range)
 
                     ' Recupérer ler paragraphe de début et de fin du tableau
-                    Dim ParagrapheDebutTable As DevExpress.XtraRichEdit.API.Native.Paragraph = CType(DocumentRichEdit, DevExpress.XtraRichEdit.API.Native.SubDocument).Paragraphs.Get(table.Range).First
-                    Dim ParagrapheFinTable As DevExpress.XtraRichEdit.API.Native.Paragraph = CType(DocumentRichEdit, DevExpress.XtraRichEdit.API.Native.SubDocument).Paragraphs.Get(table.Range).Last
+                    Dim ParagrapheDebutTable As DevExpress.XtraRichEdit.API.Native.Paragraph = DocumentRichEdit.Paragraphs.Get(table.Range).First
+                    Dim ParagrapheFinTable As DevExpress.XtraRichEdit.API.Native.Paragraph = DocumentRichEdit.Paragraphs.Get(table.Range).Last
 
                     ' Boucler sur les paragraphes et recupérer leur index pour bin les ignorés .!! on peut pas les supprimés car ça fait perdre leur compatibilité avec le siegnet 
                     For Ip As Integer = ParagrapheDebutTable.Index To ParagrapheFinTable.Index Step 1
 
-                        If Ip < CType(DocumentRichEdit, DevExpress.XtraRichEdit.API.Native.SubDocument).Paragraphs.Count Then
-                            Liste_Par_Ignorer.Add(CType(DocumentRichEdit, DevExpress.XtraRichEdit.API.Native.SubDocument).Paragraphs(Ip).Index)
+                        If Ip < DocumentRichEdit.Paragraphs.Count Then
+                            Liste_Par_Ignorer.Add(DocumentRichEdit.Paragraphs(Ip).Index)
                         End If
 
                     Next
@@ -414,17 +414,17 @@ Public Class Class_Document
                 'Réeinitaliser la liste de paragraphe ignorer 
                 Liste_Par_Ignorer.Clear()
 
-                For Each table As DevExpress.XtraRichEdit.API.Native.Implementation.NativeTable In CType(DocumentRichEdit, DevExpress.XtraRichEdit.API.Native.SubDocument).Tables.Get(CType(DocumentRichEdit, DevExpress.XtraRichEdit.API.Native.SubDocument).Range)
+                For Each table As DevExpress.XtraRichEdit.API.Native.Implementation.NativeTable In DocumentRichEdit.Tables.Get(DocumentRichEdit.Range)
 
                     ' Recupérer ler paragraphe de début et de fin du tableau
-                    Dim ParagrapheDebutTable As DevExpress.XtraRichEdit.API.Native.Paragraph = CType(DocumentRichEdit, DevExpress.XtraRichEdit.API.Native.SubDocument).Paragraphs.Get(table.Range).First
-                    Dim ParagrapheFinTable As DevExpress.XtraRichEdit.API.Native.Paragraph = CType(DocumentRichEdit, DevExpress.XtraRichEdit.API.Native.SubDocument).Paragraphs.Get(table.Range).Last
+                    Dim ParagrapheDebutTable As DevExpress.XtraRichEdit.API.Native.Paragraph = DocumentRichEdit.Paragraphs.Get(table.Range).First
+                    Dim ParagrapheFinTable As DevExpress.XtraRichEdit.API.Native.Paragraph = DocumentRichEdit.Paragraphs.Get(table.Range).Last
 
                     ' Boucler sur les paragraphes et recupérer leur index pour bin les ignorés .!! on peut pas les supprimés car ça fait perdre leur compatibilité avec le siegnet 
                     For Ip As Integer = ParagrapheDebutTable.Index To ParagrapheFinTable.Index Step 1
 
-                        If Ip < CType(DocumentRichEdit, DevExpress.XtraRichEdit.API.Native.SubDocument).Paragraphs.Count Then
-                            Liste_Par_Ignorer.Add(CType(DocumentRichEdit, DevExpress.XtraRichEdit.API.Native.SubDocument).Paragraphs(Ip).Index)
+                        If Ip < DocumentRichEdit.Paragraphs.Count Then
+                            Liste_Par_Ignorer.Add(DocumentRichEdit.Paragraphs(Ip).Index)
                         End If
 
                     Next
@@ -436,7 +436,7 @@ Public Class Class_Document
 
 
             'Boucler les paragrpahes dans le document pour y déecter les erreurs 
-            For Each ParagrapheItem In CType(DocumentRichEdit, DevExpress.XtraRichEdit.API.Native.SubDocument).Paragraphs
+            For Each ParagrapheItem In DocumentRichEdit.Paragraphs
                 'Tester si le paragraphe appartient à la liste de paragraphe des tableau à ignorer lecture 
 
                 ProgressBar.Show()
@@ -444,7 +444,7 @@ Public Class Class_Document
                 ' The step is 100 divided by the current paragraph count, which drops as
                 ' paragraphs before the first title are deleted. The bar continues from whatever
                 ' value the caller left.
-                ProgressBar.EditValue += (100 / CType(DocumentRichEdit, DevExpress.XtraRichEdit.API.Native.SubDocument).Paragraphs.Count)
+                ProgressBar.EditValue += (100 / DocumentRichEdit.Paragraphs.Count)
                 ProgressBar.Refresh()
 
                 ' Each paragraph after the first title falls into one branch, tested in this
@@ -462,7 +462,7 @@ Public Class Class_Document
                 End If
 
                 ' Extraire le texte du paragraphe courant pur le traitement ainsi 
-                paragtext = CType(DocumentRichEdit, DevExpress.XtraRichEdit.API.Native.SubDocument).GetText(ParagrapheItem.Range, OptionText)
+                paragtext = DocumentRichEdit.GetText(ParagrapheItem.Range, OptionText)
 
                 ' On traite les parag qui ne sont pas dans le tableau 
                 If FlagIdentical = False Then
@@ -480,11 +480,11 @@ Public Class Class_Document
                         'Si le titre actuel est un titre et le titre precedent est valide , if (title valide true)
                         'Sinon si le titre actuel est une localisation else if (title valide true
                         'Sinon if (titre valide true && localisation)
-                        If Regex_Import.RegexTestTitre.IsMatch(paragtext) AndAlso previoustTitre <> titre.ToString() Then
+                        If Regex_Import.RegexTestTitre.IsMatch(paragtext) AndAlso previoustTitre <> titre Then
 
                             ' Whitespace is removed before the title is compared and stored, so
                             ' previoustTitre holds the compact form from here on.
-                            titre = Regex.Replace(titre.ToString(), "\s", "").ToString()
+                            titre = Regex.Replace(titre, "\s", "")
 
                             ' Test si traitement ok , if (titre valide true && localisation false)
                             ' Modification de Titre Precedent par titre actuel 
@@ -497,7 +497,7 @@ Public Class Class_Document
                             'On joue la sequence suivante des actions 
                             ' si valide 
                             'Traiter la liste des erreur avant de commencer la traitement du paragrpahe 
-                            If IsParagraphValid(previoustTitre, titre.ToString()) Then
+                            If IsParagraphValid(previoustTitre, titre) Then
 
                                 previoustTitre = titre
                                 ListParagraphe.Add(New Class_Paragraphe(ParagrapheItem.Index, ParagrapheItem.Range, Class_Paragraphe.TypePossibleParagraphe.Titre, Nothing, paragtext))
@@ -513,8 +513,8 @@ Public Class Class_Document
                                 'Si le type d'erreur est le même que celui du titre precedent 
 
                                 ' Tester s'il entre dans le cas  un autre plus type un type petit length title - 1 , let suffix = regex savoir le suffix , indix suff 
-                                If IsParagraphNotFound(previoustTitre, titre.ToString()) _
-                               OrElse (previoustTitreIncorrecte <> Nothing AndAlso IsParagraphValid(previoustTitreIncorrecte, titre.ToString())) Then
+                                If IsParagraphNotFound(previoustTitre, titre) _
+                               OrElse (previoustTitreIncorrecte <> Nothing AndAlso IsParagraphValid(previoustTitreIncorrecte, titre)) Then
 
                                     ' if droite else if gauche 
 
@@ -614,7 +614,7 @@ Public Class Class_Document
                             localisation = False
 
 
-                        ElseIf Regex_Import.RegexTitreLocalisation.IsMatch(paragtext) AndAlso previoustTitre <> titre.ToString() Then
+                        ElseIf Regex_Import.RegexTitreLocalisation.IsMatch(paragtext) AndAlso previoustTitre <> titre Then
                             ' Si le documment comprte des sommaire a supprimer ou deja supprimé 
                             ' Si le sommaire a foramt heading supprimer tout de suite 
                             ' Suppression des paragraphes identifier comme sommaire 
@@ -637,7 +637,7 @@ Public Class Class_Document
                             End If
                             localisation = True
 
-                        ElseIf previoustTitre = titre.ToString() Then
+                        ElseIf previoustTitre = titre Then
 
 
                             ' Donc c'est un titre correcte 0000 - 0000
@@ -684,7 +684,7 @@ Public Class Class_Document
                             ' Nettoyage du document 
                             ' Supprimer ce paragraphe du documment 
                             ' Ce paragraphe n'appartient à aucun taun 
-                            CType(DocumentRichEdit, DevExpress.XtraRichEdit.API.Native.SubDocument).Delete(ParagrapheItem.Range)
+                            DocumentRichEdit.Delete(ParagrapheItem.Range)
                         End If
 
                     End If
@@ -699,7 +699,7 @@ Public Class Class_Document
                     'Nettoyage du document 
                     'Supprimer le sommaire indexer par la propriété and il appartient
                     ' En dépit d'une erreur qui peut se produire par la suite fréros de compatibilité
-                    CType(DocumentRichEdit, DevExpress.XtraRichEdit.API.Native.SubDocument).Delete(ParagrapheItem.Range)
+                    DocumentRichEdit.Delete(ParagrapheItem.Range)
                 End If
                 'Enregistrer la dernère erreur sur une variable pour la beoin de lamise à jour de la couleur de fond
                 ' Mise a jour de la couleur de fond
@@ -740,9 +740,9 @@ Public Class Class_Document
                 ' Only top-level errors are in List, so child errors get no background colour.
                 ' LireErreurPartiel sets the colour back to Transparent when it drops an error.
                 Dim RangeFore As DevExpress.XtraRichEdit.API.Native.CharacterProperties
-                RangeFore = CType(m_doc, DevExpress.XtraRichEdit.API.Native.SubDocument).BeginUpdateCharacters(Erreur.ParagrapheRange)
+                RangeFore = m_doc.BeginUpdateCharacters(Erreur.ParagrapheRange)
                 RangeFore.BackColor = Color.Thistle
-                CType(m_doc, DevExpress.XtraRichEdit.API.Native.SubDocument).EndUpdateCharacters(RangeFore)
+                m_doc.EndUpdateCharacters(RangeFore)
 
             Next
 
@@ -796,9 +796,9 @@ Public Class Class_Document
 
             ' Désactiver fond rouge 
             Dim range As DevExpress.XtraRichEdit.API.Native.CharacterProperties
-            range = CType(DocumentRichEdit, DevExpress.XtraRichEdit.API.Native.SubDocument).BeginUpdateCharacters(erreur.ParagrapheRange)
+            range = DocumentRichEdit.BeginUpdateCharacters(erreur.ParagrapheRange)
             range.BackColor = Color.Transparent
-            CType(DocumentRichEdit, DevExpress.XtraRichEdit.API.Native.SubDocument).EndUpdateCharacters(range)
+            DocumentRichEdit.EndUpdateCharacters(range)
 
             ' Supprimer le bookmark 
             BookC.Remove(erreur.Lieu)
@@ -849,7 +849,7 @@ Public Class Class_Document
                 Dim FlagIdentical As Boolean = ParagraphDepart.Type = Class_Paragraphe.TypePossibleParagraphe.Ignorer
 
                 ' Extraire le texte du paragraphe courant pur le traitement ainsi 
-                paragtext = CType(DocumentRichEdit, DevExpress.XtraRichEdit.API.Native.SubDocument).GetText(ParagraphDepart.ParagrapheRange, OptionText)
+                paragtext = DocumentRichEdit.GetText(ParagraphDepart.ParagrapheRange, OptionText)
 
 
                 ' Si pas ignorer 
@@ -877,9 +877,9 @@ Public Class Class_Document
                             'Si le titre actuel est un titre et le titre precedent est valide , if (title valide true)
                             'Sinon si le titre actuel est une localisation else if (title valide true
                             'Sinon if (titre valide true && localisation)
-                            If Regex_Import.RegexTestTitre.IsMatch(paragtext) AndAlso previoustTitre <> titre.ToString() Then
+                            If Regex_Import.RegexTestTitre.IsMatch(paragtext) AndAlso previoustTitre <> titre Then
 
-                                titre = Regex.Replace(titre.ToString(), "\s", "").ToString()
+                                titre = Regex.Replace(titre, "\s", "")
 
                                 ' Test si traitement ok , if (titre valide true && localisation false)
                                 ' Modification de Titre Precedent par titre actuel 
@@ -892,7 +892,7 @@ Public Class Class_Document
                                 'On joue la sequence suivante des actions 
                                 ' si valide 
                                 'Traiter la liste des erreur avant de commencer la traitement du paragrpahe 
-                                If IsParagraphValid(previoustTitre, titre.ToString()) Then
+                                If IsParagraphValid(previoustTitre, titre) Then
 
                                     previoustTitre = titre
                                     ParagraphDepart.Type = Class_Paragraphe.TypePossibleParagraphe.Titre
@@ -906,8 +906,8 @@ Public Class Class_Document
                                     'Si le type d'erreur est le même que celui du titre precedent 
 
                                     ' Tester s'il entre dans le cas  un autre plus type un type petit length title - 1 , let suffix = regex savoir le suffix , indix suff 
-                                    If IsParagraphNotFound(previoustTitre, titre.ToString()) _
-                                   OrElse (previoustTitreIncorrecte <> Nothing AndAlso IsParagraphValid(previoustTitreIncorrecte, titre.ToString())) Then
+                                    If IsParagraphNotFound(previoustTitre, titre) _
+                                   OrElse (previoustTitreIncorrecte <> Nothing AndAlso IsParagraphValid(previoustTitreIncorrecte, titre)) Then
 
                                         ' if droite else if gauche 
 
@@ -997,7 +997,7 @@ Public Class Class_Document
                                 End If
                                 localisation = False
 
-                            ElseIf Regex_Import.RegexTitreLocalisation.IsMatch(paragtext) AndAlso previoustTitre <> titre.ToString() Then
+                            ElseIf Regex_Import.RegexTitreLocalisation.IsMatch(paragtext) AndAlso previoustTitre <> titre Then
 
                                 If localisation = True Then
                                     ParagraphDepart.Type = Class_Paragraphe.TypePossibleParagraphe.Descriptif
@@ -1006,7 +1006,7 @@ Public Class Class_Document
                                 End If
                                 localisation = True
 
-                            ElseIf previoustTitre = titre.ToString() Then
+                            ElseIf previoustTitre = titre Then
 
 
                                 ' Donc c'est un titre correcte 0000 - 0000
@@ -1079,9 +1079,9 @@ Public Class Class_Document
 
 
                 Dim RangeFore As DevExpress.XtraRichEdit.API.Native.CharacterProperties
-                RangeFore = CType(DocumentRichEdit, DevExpress.XtraRichEdit.API.Native.SubDocument).BeginUpdateCharacters(ErreurNew.ParagrapheRange)
+                RangeFore = DocumentRichEdit.BeginUpdateCharacters(ErreurNew.ParagrapheRange)
                 RangeFore.BackColor = Color.Thistle
-                CType(DocumentRichEdit, DevExpress.XtraRichEdit.API.Native.SubDocument).EndUpdateCharacters(RangeFore)
+                DocumentRichEdit.EndUpdateCharacters(RangeFore)
             Next
 
             For Each paragraphe As Class_Paragraphe In Listeparagraphes
@@ -1104,17 +1104,17 @@ Public Class Class_Document
     ''' </summary>
     Public Function IsParagraphValid(ByVal TitrePrecedent As String, ByVal TitreActuel As String)
         ' Fonction qui juge de la validite d'un titre celon les critere difnis 
-        TitrePrecedent = Regex.Replace(Regex.Replace(TitrePrecedent, "\s", ""), Regex_Import.EnsembleSeparateurs, ".").ToString()
+        TitrePrecedent = Regex.Replace(Regex.Replace(TitrePrecedent, "\s", ""), Regex_Import.EnsembleSeparateurs, ".")
         ' Whitespace is removed before separators become dots, so "2 . 3" and "2.3" compare equal.
-        TitreActuel = Regex.Replace(Regex.Replace(TitreActuel, "\s", ""), Regex_Import.EnsembleSeparateurs, ".").ToString()
+        TitreActuel = Regex.Replace(Regex.Replace(TitreActuel, "\s", ""), Regex_Import.EnsembleSeparateurs, ".")
 
 
         If Class_Regex.Regex_Forme_Zero_Nombre.IsMatch(TitrePrecedent) Then
-            TitrePrecedent = CType(Class_Paragraphe.FiltrerTitreParagraphe(TitrePrecedent), String)
+            TitrePrecedent = Class_Paragraphe.FiltrerTitreParagraphe(TitrePrecedent)
         End If
 
         If Class_Regex.Regex_Forme_Zero_Nombre.IsMatch(TitreActuel) Then
-            TitreActuel = CType(Class_Paragraphe.FiltrerTitreParagraphe(TitreActuel), String)
+            TitreActuel = Class_Paragraphe.FiltrerTitreParagraphe(TitreActuel)
         End If
 
 
@@ -1403,11 +1403,11 @@ Public Class Class_Document
             Dim TitreActuel As String = Regex.Replace(Regex.Replace(TitreAct, "\s", ""), Regex_Import.EnsembleSeparateurs, ".")
 
             If Class_Regex.Regex_Forme_Zero_Nombre.IsMatch(TitrePrecedent) Then
-                TitrePrecedent = CType(Class_Paragraphe.FiltrerTitreParagraphe(TitrePrecedent), String)
+                TitrePrecedent = Class_Paragraphe.FiltrerTitreParagraphe(TitrePrecedent)
             End If
 
             If Class_Regex.Regex_Forme_Zero_Nombre.IsMatch(TitreActuel) Then
-                TitreActuel = CType(Class_Paragraphe.FiltrerTitreParagraphe(TitreActuel), String)
+                TitreActuel = Class_Paragraphe.FiltrerTitreParagraphe(TitreActuel)
             End If
 
             'Lancer la fonction dams les variables  Not contient 3 

@@ -119,7 +119,7 @@ Public Class Class_Erreur
         ' the anchored one. ListParagraphe needs an entry for each document paragraph, since the
         ' bound comes from the document. If none is found, index ends on the last paragraph. If
         ' the anchored paragraph is already the last, index stays on it.
-        While index < CType(Document.DocumentRichEdit, DevExpress.XtraRichEdit.API.Native.SubDocument).Paragraphs.Count - 1 AndAlso Not stop_
+        While index < Document.DocumentRichEdit.Paragraphs.Count - 1 AndAlso Not stop_
             index = index + 1
             If Document.ListParagraphe.Item(index).Type = Class_Paragraphe.TypePossibleParagraphe.Titre OrElse Document.ListParagraphe.Item(index).Type = Class_Paragraphe.TypePossibleParagraphe.TitreAncrer OrElse Document.ListParagraphe.Item(index).Type = Class_Paragraphe.TypePossibleParagraphe.TitreCorrige Then
                 If Document.IsParagraphValid(Document.ListParagraphe.Item(ParagrapheIndex).TextNonRtf, Document.ListParagraphe.Item(index).TextNonRtf) Then
@@ -138,9 +138,9 @@ Public Class Class_Erreur
     ''' paragraph matches.
     ''' </summary>
     Public Function TitleGotParent(Doc As Class_Document) As Boolean
-        If Doc.Regex_Import.RegexTestTitre.IsMatch(CType(Doc.DocumentRichEdit, DevExpress.XtraRichEdit.API.Native.SubDocument).GetText(ParagrapheRange, Doc.OptionText)) Then
+        If Doc.Regex_Import.RegexTestTitre.IsMatch(Doc.DocumentRichEdit.GetText(ParagrapheRange, Doc.OptionText)) Then
 
-            Dim ParentTitle As String = Doc.Regex_Import.RegexTestTitre.Match(CType(Doc.DocumentRichEdit, DevExpress.XtraRichEdit.API.Native.SubDocument).GetText(ParagrapheRange, Doc.OptionText)).ToString
+            Dim ParentTitle As String = Doc.Regex_Import.RegexTestTitre.Match(Doc.DocumentRichEdit.GetText(ParagrapheRange, Doc.OptionText)).ToString
 
             If Doc.Regex_Import.Parametres.ListSeparateur.Count > 0 Then
                 Dim separateur As String = ""
@@ -164,7 +164,7 @@ Public Class Class_Erreur
             ' must agree. ParentTitle is never empty, so a paragraph where the regex fails never
             ' counts as the parent.
             For index As Integer = 0 To ParagrapheIndex - 1
-                Dim match As System.Text.RegularExpressions.Match = Doc.Regex_Import.RegexTestTitre.Match(CType(Doc.DocumentRichEdit, DevExpress.XtraRichEdit.API.Native.SubDocument).GetText(Doc.ListParagraphe.Item(index).ParagrapheRange, Doc.OptionText))
+                Dim match As System.Text.RegularExpressions.Match = Doc.Regex_Import.RegexTestTitre.Match(Doc.DocumentRichEdit.GetText(Doc.ListParagraphe.Item(index).ParagrapheRange, Doc.OptionText))
 
                 If ParentTitle = match.ToString Then
                     Return True

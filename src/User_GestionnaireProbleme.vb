@@ -177,7 +177,7 @@ Public Class User_GestionnaireProbleme
         DocumentAtraitter.BookC.Remove(DocumentAtraitter.List(Position).Lieu)
         DocumentAtraitter.List(Position).Ignorer(DocumentAtraitter)
 
-        CType(DocumentAtraitter.ListParagraphe(DocumentAtraitter.List(Position).ParagrapheIndex), Class_Paragraphe).Type = Class_Paragraphe.TypePossibleParagraphe.Ignorer
+        DocumentAtraitter.ListParagraphe(DocumentAtraitter.List(Position).ParagrapheIndex).Type = Class_Paragraphe.TypePossibleParagraphe.Ignorer
         PassageFilles()
         Correcteur.ActualiserHierarchie()
         Mise_A_Jour_Composants()
@@ -235,11 +235,11 @@ Public Class User_GestionnaireProbleme
                 ' testing, and the check below tests paragraph 0. Example: index 5 with no title
                 ' in 4 to 1 stops at 5, and paragraph 0 decides. Index 0 stops at 1, and the label
                 ' is hidden.
-                Do Until PreviousTitletrouver >= Me.DocumentAtraitter.List(Me.Position).ParagrapheIndex OrElse CType(Me.DocumentAtraitter.ListParagraphe(Me.DocumentAtraitter.List(Me.Position).ParagrapheIndex - PreviousTitletrouver), Class_Paragraphe).Type = Class_Paragraphe.TypePossibleParagraphe.Titre OrElse CType(Me.DocumentAtraitter.ListParagraphe(Me.DocumentAtraitter.List(Me.Position).ParagrapheIndex - PreviousTitletrouver), Class_Paragraphe).Type = Class_Paragraphe.TypePossibleParagraphe.TitreAncrer OrElse CType(Me.DocumentAtraitter.ListParagraphe(Me.DocumentAtraitter.List(Me.Position).ParagrapheIndex - PreviousTitletrouver), Class_Paragraphe).Type = Class_Paragraphe.TypePossibleParagraphe.TitreCorrige
+                Do Until PreviousTitletrouver >= Me.DocumentAtraitter.List(Me.Position).ParagrapheIndex OrElse Me.DocumentAtraitter.ListParagraphe(Me.DocumentAtraitter.List(Me.Position).ParagrapheIndex - PreviousTitletrouver).Type = Class_Paragraphe.TypePossibleParagraphe.Titre OrElse Me.DocumentAtraitter.ListParagraphe(Me.DocumentAtraitter.List(Me.Position).ParagrapheIndex - PreviousTitletrouver).Type = Class_Paragraphe.TypePossibleParagraphe.TitreAncrer OrElse Me.DocumentAtraitter.ListParagraphe(Me.DocumentAtraitter.List(Me.Position).ParagrapheIndex - PreviousTitletrouver).Type = Class_Paragraphe.TypePossibleParagraphe.TitreCorrige
                     PreviousTitletrouver += 1
                 Loop
                 If PreviousTitletrouver <= Me.DocumentAtraitter.List(Me.Position).ParagrapheIndex Then
-                    If CType(Me.DocumentAtraitter.ListParagraphe(Me.DocumentAtraitter.List(Me.Position).ParagrapheIndex - PreviousTitletrouver), Class_Paragraphe).Type = Class_Paragraphe.TypePossibleParagraphe.Titre OrElse CType(Me.DocumentAtraitter.ListParagraphe(Me.DocumentAtraitter.List(Me.Position).ParagrapheIndex - PreviousTitletrouver), Class_Paragraphe).Type = Class_Paragraphe.TypePossibleParagraphe.TitreAncrer OrElse CType(Me.DocumentAtraitter.ListParagraphe(Me.DocumentAtraitter.List(Me.Position).ParagrapheIndex - PreviousTitletrouver), Class_Paragraphe).Type = Class_Paragraphe.TypePossibleParagraphe.TitreCorrige Then
+                    If Me.DocumentAtraitter.ListParagraphe(Me.DocumentAtraitter.List(Me.Position).ParagrapheIndex - PreviousTitletrouver).Type = Class_Paragraphe.TypePossibleParagraphe.Titre OrElse Me.DocumentAtraitter.ListParagraphe(Me.DocumentAtraitter.List(Me.Position).ParagrapheIndex - PreviousTitletrouver).Type = Class_Paragraphe.TypePossibleParagraphe.TitreAncrer OrElse Me.DocumentAtraitter.ListParagraphe(Me.DocumentAtraitter.List(Me.Position).ParagrapheIndex - PreviousTitletrouver).Type = Class_Paragraphe.TypePossibleParagraphe.TitreCorrige Then
                         Me.TextTitrePre.Text = "Article précédent : " & Me.DocumentAtraitter.ListParagraphe(Me.DocumentAtraitter.List(Me.Position).ParagrapheIndex - PreviousTitletrouver).TextNonRtf.Trim()
                         TextTitrePre.Show()
                     Else
@@ -831,7 +831,7 @@ Public Class User_GestionnaireProbleme
         Dim i As Integer = 1
         ' Walks back to the nearest Titre, TitreAncrer or TitreCorrige before the current
         ' ambiguity, or to the first paragraph when no such paragraph comes before it.
-        Do While Me.DocumentAtraitter.List(Me.Position).ParagrapheIndex - i > 0 AndAlso CType(Me.DocumentAtraitter.ListParagraphe(Me.DocumentAtraitter.List(Me.Position).ParagrapheIndex - i), Class_Paragraphe).Type <> Class_Paragraphe.TypePossibleParagraphe.Titre AndAlso CType(Me.DocumentAtraitter.ListParagraphe(Me.DocumentAtraitter.List(Me.Position).ParagrapheIndex - i), Class_Paragraphe).Type <> Class_Paragraphe.TypePossibleParagraphe.TitreAncrer AndAlso CType(Me.DocumentAtraitter.ListParagraphe(Me.DocumentAtraitter.List(Me.Position).ParagrapheIndex - i), Class_Paragraphe).Type <> Class_Paragraphe.TypePossibleParagraphe.TitreCorrige
+        Do While Me.DocumentAtraitter.List(Me.Position).ParagrapheIndex - i > 0 AndAlso Me.DocumentAtraitter.ListParagraphe(Me.DocumentAtraitter.List(Me.Position).ParagrapheIndex - i).Type <> Class_Paragraphe.TypePossibleParagraphe.Titre AndAlso Me.DocumentAtraitter.ListParagraphe(Me.DocumentAtraitter.List(Me.Position).ParagrapheIndex - i).Type <> Class_Paragraphe.TypePossibleParagraphe.TitreAncrer AndAlso Me.DocumentAtraitter.ListParagraphe(Me.DocumentAtraitter.List(Me.Position).ParagrapheIndex - i).Type <> Class_Paragraphe.TypePossibleParagraphe.TitreCorrige
             i += 1
         Loop
         Correcteur.RichEditControl1.Document.CaretPosition = Me.DocumentAtraitter.ListParagraphe(Me.DocumentAtraitter.List(Me.Position).ParagrapheIndex - i).ParagrapheRange.End

@@ -274,13 +274,13 @@ Public Class frm_CorrecteurDocxEtRtf
     End Sub
 
     Private Sub Button_first_title_ItemClick(sender As Object, e As ItemClickEventArgs) Handles Button_first_title.ItemClick
-        RichEditControl1.Document.CaretPosition = (DirectCast(RichEditControl1.Document, SubDocument)).Paragraphs.First.Range.Start
+        RichEditControl1.Document.CaretPosition = RichEditControl1.Document.Paragraphs.First.Range.Start
         RichEditControl1.ScrollToCaret(0.5)
     End Sub
 
     Private Sub Last_title_ItemClick(sender As Object, e As ItemClickEventArgs) Handles opt_last_titre.ItemClick
         ' Moves to the end of the last paragraph, whatever its type.
-        RichEditControl1.Document.CaretPosition = (DirectCast(RichEditControl1.Document, SubDocument)).Paragraphs.Last.Range.End
+        RichEditControl1.Document.CaretPosition = RichEditControl1.Document.Paragraphs.Last.Range.End
         RichEditControl1.ScrollToCaret(0.5)
     End Sub
 
@@ -341,7 +341,7 @@ Public Class frm_CorrecteurDocxEtRtf
 
     Private Sub BarButtonItem1_ItemClick(sender As Object, e As ItemClickEventArgs) Handles trouver_erreur.ItemClick
         Cursor.Current = Cursors.WaitCursor
-        Dim corp As Class_Corpus = CType(TreeList2.GetFocusedRow(), Class_Corpus)
+        Dim corp As Class_Corpus = TreeList2.GetFocusedRow()
         Dim i As Integer = 0
         ' ListErreurs is assumed sorted by ParagrapheIndex. This picks the first error at or after
         ' the title's paragraph, which can belong to a later title; the message shows only when
@@ -384,8 +384,8 @@ Public Class frm_CorrecteurDocxEtRtf
     Private Sub RichEditControl1_PopupMenuShowing(sender As Object, e As DevExpress.XtraRichEdit.PopupMenuShowingEventArgs) Handles RichEditControl1.PopupMenuShowing
         ' The count is read once, so removing index 0 that many times empties the menu; PopupMenu2
         ' is shown from MouseDown instead.
-        For i As Integer = 0 To DirectCast(e.Menu, DevExpress.Utils.Menu.DXSubMenuItem).Items.Count - 1
-            DirectCast(e.Menu, DevExpress.Utils.Menu.DXSubMenuItem).Items.RemoveAt(0)
+        For i As Integer = 0 To e.Menu.Items.Count - 1
+            e.Menu.Items.RemoveAt(0)
         Next
     End Sub
 
@@ -502,7 +502,7 @@ Public Class frm_CorrecteurDocxEtRtf
         ' stays fixed.
         If e.Column.VisibleIndex = 1 Then
             Cursor.Current = Cursors.WaitCursor
-            Dim corp As Class_Corpus = CType(TreeList2.GetFocusedRow(), Class_Corpus)
+            Dim corp As Class_Corpus = TreeList2.GetFocusedRow()
             Dim i As Integer = 0
             ' Same search as the find-ambiguity button, reached by clicking the state column.
             While i < ListErreurs.Count AndAlso corp.Paragraph.ParagrapheIndex > ListErreurs(i).ParagrapheIndex

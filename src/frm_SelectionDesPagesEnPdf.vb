@@ -145,10 +145,10 @@ Public Class frm_SelectionDesPagesEnPdf
         For i As Integer = 1 To TileView1.DataRowCount
             If Not ListSupprimer.Contains(i) Then
                 ListSupprimer.Add(i)
-                Dim item As TileViewItemInfo = TileView1.GetViewInfo().ViewInfo.Groups(0).Items.OfType(Of TileViewItemInfo).Where(Function(t) TryCast(CType(t, TileViewItemInfo).Item, TileViewItem).RowHandle + 1 = i).FirstOrDefault()
+                Dim item As TileViewItemInfo = TileView1.GetViewInfo().ViewInfo.Groups(0).Items.OfType(Of TileViewItemInfo).Where(Function(t) TryCast(t.Item, TileViewItem).RowHandle + 1 = i).FirstOrDefault()
                 If item IsNot Nothing Then
 
-                    TryCast(CType(item, TileViewItemInfo).Item, TileViewItem).BackgroundImage = Nothing
+                    TryCast(item.Item, TileViewItem).BackgroundImage = Nothing
 
                 End If
 
@@ -167,10 +167,10 @@ Public Class frm_SelectionDesPagesEnPdf
 
             ' Only tiles present in the view info are found. Any other tile gets its background
             ' from TileView1_ItemCustomize when it is drawn.
-            Dim item As TileViewItemInfo = TileView1.GetViewInfo().ViewInfo.Groups(0).Items.OfType(Of TileViewItemInfo).Where(Function(t) TryCast(CType(t, TileViewItemInfo).Item, TileViewItem).RowHandle + 1 = iteration).FirstOrDefault()
+            Dim item As TileViewItemInfo = TileView1.GetViewInfo().ViewInfo.Groups(0).Items.OfType(Of TileViewItemInfo).Where(Function(t) TryCast(t.Item, TileViewItem).RowHandle + 1 = iteration).FirstOrDefault()
             If item IsNot Nothing Then
 
-                TryCast(CType(item, TileViewItemInfo).Item, TileViewItem).BackgroundImage = ImageCollection1.Images(3)
+                TryCast(item.Item, TileViewItem).BackgroundImage = ImageCollection1.Images(3)
 
             End If
         Next
@@ -281,10 +281,10 @@ Public Class frm_SelectionDesPagesEnPdf
         ' Déselectionner does the reverse.
         If TileView1.FocusedRowHandle >= 0 AndAlso ListSupprimer.Contains(TileView1.FocusedRowHandle + 1) Then
             ListSupprimer.Remove(TileView1.FocusedRowHandle + 1)
-            Dim item As TileViewItemInfo = TileView1.GetViewInfo().ViewInfo.Groups(0).Items.OfType(Of TileViewItemInfo).Where(Function(t) TryCast(CType(t, TileViewItemInfo).Item, TileViewItem).RowHandle + 1 = TileView1.FocusedRowHandle + 1).FirstOrDefault()
+            Dim item As TileViewItemInfo = TileView1.GetViewInfo().ViewInfo.Groups(0).Items.OfType(Of TileViewItemInfo).Where(Function(t) TryCast(t.Item, TileViewItem).RowHandle + 1 = TileView1.FocusedRowHandle + 1).FirstOrDefault()
             If item IsNot Nothing Then
 
-                TryCast(CType(item, TileViewItemInfo).Item, TileViewItem).BackgroundImage = ImageCollection1.Images(3)
+                TryCast(item.Item, TileViewItem).BackgroundImage = ImageCollection1.Images(3)
 
             End If
 
@@ -306,10 +306,10 @@ Public Class frm_SelectionDesPagesEnPdf
     Public Sub Deselectionner_ItemClick(ByVal sender As Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles Deselectionner.ItemClick
         If TileView1.FocusedRowHandle >= 0 AndAlso Not ListSupprimer.Contains(TileView1.FocusedRowHandle + 1) Then
             ListSupprimer.Add(TileView1.FocusedRowHandle + 1)
-            Dim item As TileViewItemInfo = TileView1.GetViewInfo().ViewInfo.Groups(0).Items.OfType(Of TileViewItemInfo).Where(Function(t) TryCast(CType(t, TileViewItemInfo).Item, TileViewItem).RowHandle + 1 = TileView1.FocusedRowHandle + 1).FirstOrDefault()
+            Dim item As TileViewItemInfo = TileView1.GetViewInfo().ViewInfo.Groups(0).Items.OfType(Of TileViewItemInfo).Where(Function(t) TryCast(t.Item, TileViewItem).RowHandle + 1 = TileView1.FocusedRowHandle + 1).FirstOrDefault()
             If item IsNot Nothing Then
 
-                TryCast(CType(item, TileViewItemInfo).Item, TileViewItem).BackgroundImage = Nothing
+                TryCast(item.Item, TileViewItem).BackgroundImage = Nothing
 
             End If
         End If
