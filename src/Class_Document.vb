@@ -238,7 +238,6 @@ Public Class Class_Document
                 If IgnorerParagraph = True OrElse Regex_Import.RegexTestTitre.IsMatch(DocumentRichEdit.GetText(Paragrpahe.Range, OptionText)) = False Then
 
                     ' Avancer au suivant 
-                    DocumentRichEdit.GetText(Paragrpahe.Range, OptionText)
                     n += 1
 
                 Else

@@ -184,18 +184,6 @@ Public Class Class_Parametres_import
     ' IDisposable
     Protected Overridable Sub Dispose(disposing As Boolean)
         If Not Me.disposedValue Then
-            For Each Localisation In Me._ListLocalisation
-
-            Next
-            For Each Separateur In Me._ListSeparateur
-
-            Next
-            For Each Prefixe In Me._ListPrefixes
-
-            Next
-            For Each Suffixe In Me._ListSuffixes
-
-            Next
             Me._Lire_Prefixes = False
             Me._Lire_casse = False
             Me._Lire_tableau = False

@@ -30,10 +30,9 @@ Module Main
 
             If Search_File.ShowDialog() = DialogResult.OK Then
                 If Search_File.CheckFileExists = True Then
-                    NomFichierImporte = Search_File.SafeFileName.ToString.Substring(Search_File.SafeFileName.ToString.LastIndexOf(".") + 1, Search_File.SafeFileName.ToString.Length - Search_File.SafeFileName.ToString.LastIndexOf(".") - 1)
                     ' The dialog filter guarantees an extension, so a dot is always found. The
                     ' name without its extension becomes the default save name.
-                    NomFichierImporte = Search_File.SafeFileName.ToString.Substring(0, Search_File.SafeFileName.ToString.LastIndexOf("."))
+                    NomFichierImporte = Search_File.SafeFileName.Substring(0, Search_File.SafeFileName.LastIndexOf("."))
                     CheminFichierWord = Search_File.FileName
                 Else
                     MessageBox.Show("Le fichier est introuvable", "Erreur d'ouverture du fichier", MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -143,7 +142,6 @@ Module Main
                         System.IO.File.Copy(CheminFichierWord, Application.StartupPath & "\Document_Import_Sans_Mise_En_Forme.docx")
                         Using Rich As New RichEditControl
                             Rich.LoadDocument(Application.StartupPath & "\Document_Import_Sans_Mise_En_Forme.docx", DocumentFormat.OpenXml)
-                            Rich.LoadDocument(Application.StartupPath & "\Document_Import_Sans_Mise_En_Forme.docx", DocumentFormat.OpenXml)
                             Using frm_Chargement As New frm_Chargement
                                 frm_Chargement.c_text.Text = "Conversion des éléments"
                                 frm_Chargement.Show()
@@ -186,7 +184,6 @@ Module Main
                     For Each item In ListPDFThumb
                         item.Dispose()
                     Next
-                    ListPDFThumb = New List(Of Class_PdfThumb)
                     ListPDFThumb = ChargementPDF(CheminFichierWord)
 
                 ElseIf DialogAffichage = DialogResult.Cancel Then
@@ -251,9 +248,6 @@ Module Main
                             frm_Chargement.Refresh()
                         Loop
 
-                        For Each itemPages In ListPages
-
-                        Next
                         ListPages = Nothing
                         ' The result goes to a separate file, which is the document loaded for
                         ' analysis below.
@@ -331,8 +325,7 @@ Module Main
                 End If
             Loop Until ImportOk
 
-            Dim NouvelleAnalyse As New AnalyseSQL("SOFTWARE\TALSAVAN\MultiDoc12", "\Options", Fichier_Sauvegarde.FileName, Application.StartupPath & "\Modele_Creation_Affaires.mddx")
-            Dim analyseSQL_Import As AnalyseSQL = NouvelleAnalyse
+            Dim analyseSQL_Import As New AnalyseSQL("SOFTWARE\TALSAVAN\MultiDoc12", "\Options", Fichier_Sauvegarde.FileName, Application.StartupPath & "\Modele_Creation_Affaires.mddx")
             ' The suffix and prefix tables are written only when reading them is enabled in the
             ' options.
             If Class_Parametres_import.Lire_Suffixes Then analyseSQL_Import.Mettre_A_Jour_Table_Suffixe(Class_Parametres_import.ListSuffixes)

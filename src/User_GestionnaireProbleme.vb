@@ -213,7 +213,6 @@ Public Class User_GestionnaireProbleme
                 ' outcome, but TitleGotParent is still called.
                 Dim TitleHasParent As Boolean = DocumentAtraitter.List(Position).TitleGotParent(DocumentAtraitter)
                 If Not TitleHasParent AndAlso DocumentAtraitter.List(Position).Description = Class_Erreur.DescriptionPossible.DecalageTitrePrecedent Then
-                    DocumentAtraitter.Regex_Import.RegexTestTitre.Match(DocumentAtraitter.DocumentRichEdit.GetText(DocumentAtraitter.List(Position).ParagrapheRange, DocumentAtraitter.OptionText))
                     Btn_ancrer.Enabled = True
                     Btn_ancrer.Show()
                     Btn_texte_art_correct.Show()
@@ -541,7 +540,6 @@ Public Class User_GestionnaireProbleme
                 If Not Localisation Then
                     'A l'envers pour optimiser le code
                     Dim Match_Titre As Match = Me.DocumentAtraitter.Regex_Import.RegexTestTitre.Match(Me.DocumentAtraitter.DocumentRichEdit.GetText(param_paragraphe.ParagrapheRange, Me.DocumentAtraitter.OptionText))
-                    Dim str As String = Me.DocumentAtraitter.DocumentRichEdit.GetText(param_paragraphe.ParagrapheRange, Me.DocumentAtraitter.OptionText)
                     ' VB treats Nothing as an empty string in this comparison, so an empty match
                     ' does not count as a title.
                     If Match_Titre.ToString <> Nothing Then

@@ -259,7 +259,7 @@ Public Class frm_SelectionDesPagesEnPdf
                 ' The extension is the text after the last dot, e.g. "plan.docx": the dot is at 4,
                 ' length 9, so Substring(5, 4) gives "docx". With no dot, LastIndexOf gives -1 and
                 ' the whole name is kept.
-                Extension = ofd.SafeFileName.ToString.Substring(ofd.SafeFileName.ToString.LastIndexOf(".") + 1, ofd.SafeFileName.ToString.Length - ofd.SafeFileName.ToString.LastIndexOf(".") - 1)
+                Extension = ofd.SafeFileName.Substring(ofd.SafeFileName.LastIndexOf(".") + 1, ofd.SafeFileName.Length - ofd.SafeFileName.LastIndexOf(".") - 1)
                 CheminFichier = ofd.FileName
                 btn_supp_formatting.Enabled = True
                 ' Retry tells the caller to reload from the new CheminFichier and Extension, read
