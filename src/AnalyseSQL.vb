@@ -48,7 +48,7 @@ Public Class AnalyseSQL
                          Dim idLocalisation As Object = DBNull.Value
                          If article.Description IsNot Nothing Then
                              idDescription = article.Description.ID
-                             Inserer(cnx, "INSERT INTO Descriptions (ID, Rtf) VALUES (@id, @rtf)", "@id", idDescription, "@rtf", article.Description.Desciption)
+                             Inserer(cnx, "INSERT INTO Descriptions (ID, Rtf) VALUES (@id, @rtf)", "@id", idDescription, "@rtf", article.Description.Description)
                          End If
                          If article.Localisation IsNot Nothing Then
                              idLocalisation = article.Localisation.ID

@@ -9,7 +9,7 @@ Public Class Class_Article
     Private m_pere_id As Integer
     Private m_EnTete As String
     Private m_corps As String
-    Private m_desciption As Class_Description
+    Private m_description As Class_Description
     Private m_localisation As Class_Localisation
     Private m_id_prefixe As Integer = 0
     Private m_id_suffixe As Integer = 0
@@ -53,10 +53,10 @@ Public Class Class_Article
     End Property
     Public Property Description As Class_Description
         Get
-            Return m_desciption
+            Return m_description
         End Get
         Set(value As Class_Description)
-            m_desciption = value
+            m_description = value
         End Set
     End Property
     Public Property Pere As Integer

@@ -10,7 +10,7 @@ Public Class Class_Corpus
     Private m_pere_id As Integer
     Private m_corps As String
     Private m_EnTete As String
-    Private m_desciption As Boolean
+    Private m_description As Boolean
     Private m_localisation As Boolean
     Private m_possede_ambiguite As Boolean
     Private m_paragraphe As Class_Paragraphe
@@ -22,8 +22,8 @@ Public Class Class_Corpus
     ''' <summary>
     ''' Constructeur classique d'un Corpus
     ''' </summary>
-    Public Sub New(ByVal ID As Integer, ByVal Paragraph As Class_Paragraphe, ByVal ListSeprateurs As List(Of String), ByVal EnsembleSeparateurs As String)
-        Me.m_desciption = False
+    Public Sub New(ByVal ID As Integer, ByVal Paragraph As Class_Paragraphe, ByVal ListSeparateurs As List(Of String), ByVal EnsembleSeparateurs As String)
+        Me.m_description = False
         Me.m_localisation = False
         Me.m_id = ID
         Me.m_paragraphe = Paragraph
@@ -33,7 +33,7 @@ Public Class Class_Corpus
     ''' Constructeur brut d'un Corpus vide
     ''' </summary>
     Public Sub New(ByVal ID As Integer)
-        Me.m_desciption = False
+        Me.m_description = False
         Me.m_localisation = False
         Me.m_id = ID
     End Sub
@@ -82,10 +82,10 @@ Public Class Class_Corpus
     ''' </summary>
     Public Property Description As Boolean
         Get
-            Return Me.m_desciption
+            Return Me.m_description
         End Get
         Set(value As Boolean)
-            Me.m_desciption = value
+            Me.m_description = value
         End Set
     End Property
 
@@ -257,7 +257,7 @@ Public Class Class_Corpus
             Me.m_pere_id = Nothing
             Me.m_corps = Nothing
             Me.m_EnTete = Nothing
-            Me.m_desciption = Nothing
+            Me.m_description = Nothing
             Me.m_localisation = Nothing
             If Me.m_paragraphe IsNot Nothing Then Me.m_paragraphe.Dispose()
         End If

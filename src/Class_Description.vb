@@ -38,7 +38,7 @@ Public Class Class_Description
     ''' <summary>
     ''' Texte de la description
     ''' </summary>
-    Public Property Desciption As String
+    Public Property Description As String
         Get
             Return Me.m_description
         End Get

@@ -16,7 +16,7 @@ Public Class Class_Document
 
     ' Class Pour gérer un document
     Private m_list As BindingList(Of Class_Erreur)
-    Private m_ListParagrpahe As BindingList(Of Class_Paragraphe)
+    Private m_ListParagraphe As BindingList(Of Class_Paragraphe)
     Private m_doc As DevExpress.XtraRichEdit.API.Native.Document
     Private m_ErreurFatales As Integer
     Private m_Avertissement As Integer
@@ -35,7 +35,7 @@ Public Class Class_Document
 
         m_doc = Document
         m_list = ListErreurs
-        m_ListParagrpahe = ListParagraphe
+        m_ListParagraphe = ListParagraphe
         ' BookC is read once here; assigning DocumentRichEdit later leaves it on the bookmarks of
         ' the first document.
         m_BookC = m_doc.Bookmarks
@@ -61,10 +61,10 @@ Public Class Class_Document
     Public Property ListParagraphe As BindingList(Of Class_Paragraphe)
         ' Liste de paragraphes situés dans ce document 
         Get
-            Return m_ListParagrpahe
+            Return m_ListParagraphe
         End Get
         Set(ByVal value As BindingList(Of Class_Paragraphe))
-            m_ListParagrpahe = value
+            m_ListParagraphe = value
         End Set
     End Property
 
@@ -223,19 +223,19 @@ Public Class Class_Document
             If DocumentRichEdit.Paragraphs.Count - 1 > n Then
                 'On récupére le paragraphe le texte correspondant 
                 ' On extrait le texte de ce paragraphe 
-                Dim Paragrpahe As DevExpress.XtraRichEdit.API.Native.Paragraph = DocumentRichEdit.Paragraphs.Item(n)
+                Dim Paragraphe As DevExpress.XtraRichEdit.API.Native.Paragraph = DocumentRichEdit.Paragraphs.Item(n)
 
                 IgnorerParagraph = False
 
                 ' A table paragraph is never taken as the first title, so a table before the first
                 ' title is deleted with the rest.
-                If Liste_Par_Ignorer.Contains(Paragrpahe.Index) Then
+                If Liste_Par_Ignorer.Contains(Paragraphe.Index) Then
 
                     IgnorerParagraph = True
 
                 End If
 
-                If IgnorerParagraph = True OrElse Regex_Import.RegexTestTitre.IsMatch(DocumentRichEdit.GetText(Paragrpahe.Range, OptionText)) = False Then
+                If IgnorerParagraph = True OrElse Regex_Import.RegexTestTitre.IsMatch(DocumentRichEdit.GetText(Paragraphe.Range, OptionText)) = False Then
 
                     ' Avancer au suivant 
                     n += 1
@@ -276,7 +276,7 @@ Public Class Class_Document
     ''' so each insertion only shifts paragraphs already processed. Only paragraphs in a list (a
     ''' ListIndex of 0 or more) are collected.
     ''' </summary>
-    Public Shared Sub SupprimerTitreEtRempalcer(ByRef ProgressBar As DevExpress.XtraEditors.ProgressBarControl, ByRef DocumentRichEdit As DevExpress.XtraRichEdit.API.Native.Document, ByRef OptionText As DevExpress.XtraRichEdit.API.Native.Implementation.TextFragmentOptions)
+    Public Shared Sub SupprimerTitreEtRemplacer(ByRef ProgressBar As DevExpress.XtraEditors.ProgressBarControl, ByRef DocumentRichEdit As DevExpress.XtraRichEdit.API.Native.Document, ByRef OptionText As DevExpress.XtraRichEdit.API.Native.Implementation.TextFragmentOptions)
         ' Ajouter paragraphe avec format heading dans une liste 
         Dim ParagrapheHeading As New BindingList(Of DevExpress.XtraRichEdit.API.Native.Paragraph)
         ' ajouter tout paragraphe avec un listeindex >=0 donc ici
@@ -290,12 +290,12 @@ Public Class Class_Document
         Next
 
         Dim PreviousParagraphText As String
-        Dim ActuelParagrpahText As String
+        Dim ActuelParagraphText As String
 
         Try
 
             PreviousParagraphText = ""
-            ActuelParagrpahText = ""
+            ActuelParagraphText = ""
 
             For Each Paragraphe As DevExpress.XtraRichEdit.API.Native.Paragraph In ParagrapheHeading
 
@@ -315,9 +315,9 @@ Public Class Class_Document
                     ' differ by 4 characters, so "3.2 " is inserted at the start of the paragraph.
                     ' If removal made the text longer, Substring throws and the Catch ends the
                     ' whole loop, leaving the remaining paragraphs numbered.
-                    ActuelParagrpahText = DocumentRichEdit.GetText(Paragraphe.Range, OptionText)
+                    ActuelParagraphText = DocumentRichEdit.GetText(Paragraphe.Range, OptionText)
                     'Suppression 
-                    DocumentRichEdit.InsertText(Paragraphe.Range.Start, PreviousParagraphText.Substring(0, (PreviousParagraphText.Length - ActuelParagrpahText.Length)))
+                    DocumentRichEdit.InsertText(Paragraphe.Range.Start, PreviousParagraphText.Substring(0, (PreviousParagraphText.Length - ActuelParagraphText.Length)))
 
 
                 End If
@@ -352,12 +352,12 @@ Public Class Class_Document
             'Liste de parag à ignorer
             Dim Liste_Par_Ignorer As New List(Of Integer)
 
-            Dim FlagIdentical As Boolean = False
+            Dim FlagIgnorer As Boolean = False
 
             'Test differentes erreurs 
             Dim TitreParentetabl As Boolean = False
-            Dim previoustTitre As String = Nothing
-            Dim previoustTitreIncorrecte As String = Nothing
+            Dim previousTitre As String = Nothing
+            Dim previousTitreIncorrecte As String = Nothing
             Dim localisation As Boolean = False
             Dim titre As String = ""
             Dim paragtext As String = ""
@@ -448,15 +448,15 @@ Public Class Class_Document
 
                 ' Each paragraph after the first title falls into one branch, tested in this
                 ' order: a title differing from the previous one, a location, a repeat of the
-                ' previous title, and otherwise a description. In VB, the test previoustTitre <>
+                ' previous title, and otherwise a description. In VB, the test previousTitre <>
                 ' Nothing is also false for an empty string.
-                FlagIdentical = False
+                FlagIgnorer = False
 
                 ' Paragraphs found in tables above are listed as Ignorer after the first title and
                 ' deleted before it.
                 If Liste_Par_Ignorer.Contains(ParagrapheItem.Index) Then
 
-                    FlagIdentical = True
+                    FlagIgnorer = True
 
                 End If
 
@@ -464,7 +464,7 @@ Public Class Class_Document
                 paragtext = DocumentRichEdit.GetText(ParagrapheItem.Range, OptionText)
 
                 ' On traite les parag qui ne sont pas dans le tableau 
-                If FlagIdentical = False Then
+                If FlagIgnorer = False Then
 
                     ' Seulemnt si le titre preceddent, même forme que le titre fixé par le regex
 
@@ -472,22 +472,22 @@ Public Class Class_Document
 
                     ' Verification de validité 
 
-                    If previoustTitre <> Nothing Then
+                    If previousTitre <> Nothing Then
 
                         'Le traitement dans ce bloque s'execute que s'il existe un titre valide precedent qui est considérer comme parent de descendants potentiels
                         ' Extraction de certains champs defin de voir s'il y'a un title
                         'Si le titre actuel est un titre et le titre precedent est valide , if (title valide true)
                         'Sinon si le titre actuel est une localisation else if (title valide true
                         'Sinon if (titre valide true && localisation)
-                        If Regex_Import.RegexTestTitre.IsMatch(paragtext) AndAlso previoustTitre <> titre Then
+                        If Regex_Import.RegexTestTitre.IsMatch(paragtext) AndAlso previousTitre <> titre Then
 
                             ' Whitespace is removed before the title is compared and stored, so
-                            ' previoustTitre holds the compact form from here on.
+                            ' previousTitre holds the compact form from here on.
                             titre = Regex.Replace(titre, "\s", "")
 
                             ' Test si traitement ok , if (titre valide true && localisation false)
                             ' Modification de Titre Precedent par titre actuel 
-                            ' Modification également de previoustTitreIncorrect par titre Incorrect 
+                            ' Modification également de previousTitreIncorrecte par titre Incorrect 
                             ' Modifier la liste de paragraphe & ercurs courante et actuelle 
                             ' Modifier le flag d'erreur 
                             ' Si  titre non valide et titreIncorrect valide error else continuer 
@@ -496,12 +496,12 @@ Public Class Class_Document
                             'On joue la sequence suivante des actions 
                             ' si valide 
                             'Traiter la liste des erreur avant de commencer la traitement du paragrpahe 
-                            If IsParagraphValid(previoustTitre, titre) Then
+                            If IsParagraphValid(previousTitre, titre) Then
 
-                                previoustTitre = titre
+                                previousTitre = titre
                                 ListParagraphe.Add(New Class_Paragraphe(ParagrapheItem.Index, ParagrapheItem.Range, Class_Paragraphe.TypePossibleParagraphe.Titre, Nothing, paragtext))
                                 TitreParentetabl = True
-                                previoustTitreIncorrecte = Nothing
+                                previousTitreIncorrecte = Nothing
 
 
                             Else
@@ -512,8 +512,8 @@ Public Class Class_Document
                                 'Si le type d'erreur est le même que celui du titre precedent 
 
                                 ' Tester s'il entre dans le cas  un autre plus type un type petit length title - 1 , let suffix = regex savoir le suffix , indix suff 
-                                If IsParagraphNotFound(previoustTitre, titre) _
-                               OrElse (previoustTitreIncorrecte <> Nothing AndAlso IsParagraphValid(previoustTitreIncorrecte, titre)) Then
+                                If IsParagraphNotFound(previousTitre, titre) _
+                               OrElse (previousTitreIncorrecte <> Nothing AndAlso IsParagraphValid(previousTitreIncorrecte, titre)) Then
 
                                     ' if droite else if gauche 
 
@@ -565,7 +565,7 @@ Public Class Class_Document
 
                                     ' Traitement de l'erreur 
                                     ' Mise à jour liste erreurs 
-                                    previoustTitreIncorrecte = titre
+                                    previousTitreIncorrecte = titre
 
                                 Else
                                     ' Cas le où le paragraphe ne cadre pas avec son niveau dans l'arborescence
@@ -573,7 +573,7 @@ Public Class Class_Document
 
                                         ' The grouping rule is the same as above. Each top-level
                                         ' ParentIntrouvable adds one to ErreurFatales, and
-                                        ' previoustTitreIncorrecte is left unchanged.
+                                        ' previousTitreIncorrecte is left unchanged.
                                         ErreurActuelle = New Class_Erreur(BookC.Create(ParagrapheItem.Range.Start, ParagrapheItem.Range.Length - 1, ParagrapheItem.Index.ToString()), Class_Erreur.DescriptionPossible.ParentIntrouvable, ParagrapheItem.Index, ParagrapheItem.Range, New List(Of Class_Erreur), False)
 
 
@@ -613,7 +613,7 @@ Public Class Class_Document
                             localisation = False
 
 
-                        ElseIf Regex_Import.RegexTitreLocalisation.IsMatch(paragtext) AndAlso previoustTitre <> titre Then
+                        ElseIf Regex_Import.RegexTitreLocalisation.IsMatch(paragtext) AndAlso previousTitre <> titre Then
                             ' Si le documment comprte des sommaire a supprimer ou deja supprimé 
                             ' Si le sommaire a foramt heading supprimer tout de suite 
                             ' Suppression des paragraphes identifier comme sommaire 
@@ -636,7 +636,7 @@ Public Class Class_Document
                             End If
                             localisation = True
 
-                        ElseIf previoustTitre = titre Then
+                        ElseIf previousTitre = titre Then
 
 
                             ' Donc c'est un titre correcte 0000 - 0000
@@ -644,7 +644,7 @@ Public Class Class_Document
                             ErreurActuelle = New Class_Erreur(BookC.Create(ParagrapheItem.Range.Start, ParagrapheItem.Range.Length - 1, ParagrapheItem.Index), Class_Erreur.DescriptionPossible.TitreIdentiquePrecedent, ParagrapheItem.Index, ParagrapheItem.Range, New List(Of Class_Erreur), False)
 
                             ' A repeat of the previous accepted title always becomes a new
-                            ' top-level fatal error, never grouped. It leaves previoustTitre and
+                            ' top-level fatal error, never grouped. It leaves previousTitre and
                             ' TitreParentetabl unchanged.
                             Try
 
@@ -671,7 +671,7 @@ Public Class Class_Document
                             ' title without any sequence check. Paragraphs before it, in a table
                             ' or not, are deleted instead of listed, so ListParagraphe starts with
                             ' this title.
-                            previoustTitre = titre
+                            previousTitre = titre
                             TitreParentetabl = True
 
                             ' Titre Valdie donc on traite
@@ -688,7 +688,7 @@ Public Class Class_Document
 
                     End If
 
-                ElseIf FlagIdentical = True AndAlso previoustTitre IsNot Nothing Then
+                ElseIf FlagIgnorer = True AndAlso previousTitre IsNot Nothing Then
                     ' Ajout du paragraphe comme étant ignorer paragraphs.add type paragraphe ignorer 
                     ' Dans Else On supprile prblm de compatibilié d'ou un décalage in procéder à sa suppression 
                     ' paragraph ignorer compte
@@ -715,12 +715,12 @@ Public Class Class_Document
             TitreParentetabl = False
 
             '':  Réinitiliser toutes les variables 
-            If previoustTitre IsNot Nothing Then
-                previoustTitre = Nothing
+            If previousTitre IsNot Nothing Then
+                previousTitre = Nothing
             End If
 
-            If previoustTitreIncorrecte IsNot Nothing Then
-                previoustTitreIncorrecte = Nothing
+            If previousTitreIncorrecte IsNot Nothing Then
+                previousTitreIncorrecte = Nothing
             End If
 
             ' Vider la localisation 
@@ -766,8 +766,8 @@ Public Class Class_Document
         Dim ListErreurASupp As New List(Of Class_Erreur)
         ' Réinitialiser la liste des erreurs 
 
-        Dim previoustTitre As String = Nothing
-        Dim previoustTitreIncorrecte As String = Nothing
+        Dim previousTitre As String = Nothing
+        Dim previousTitreIncorrecte As String = Nothing
         Dim TitreParentetabl As Boolean = False
 
         Dim localisation As Boolean = False
@@ -845,7 +845,7 @@ Public Class Class_Document
 
                 ' Whether a paragraph is skipped comes from its stored Type, not from the tables
                 ' of the document.
-                Dim FlagIdentical As Boolean = ParagraphDepart.Type = Class_Paragraphe.TypePossibleParagraphe.Ignorer
+                Dim FlagIgnorer As Boolean = ParagraphDepart.Type = Class_Paragraphe.TypePossibleParagraphe.Ignorer
 
                 ' Extraire le texte du paragraphe courant pur le traitement ainsi 
                 paragtext = DocumentRichEdit.GetText(ParagraphDepart.ParagrapheRange, OptionText)
@@ -853,7 +853,7 @@ Public Class Class_Document
 
                 ' Si pas ignorer 
 
-                If FlagIdentical = False Then
+                If FlagIgnorer = False Then
 
                     ' on traite seulement la nouvelle listepara avec la liste paragraphe
 
@@ -869,20 +869,20 @@ Public Class Class_Document
 
                         ' Verification de validité 
 
-                        If previoustTitre <> Nothing Then
+                        If previousTitre <> Nothing Then
 
                             'Le traitement dans ce bloque s'execute que s'il existe un titre valide precedent qui est considérer comme parent de descendants potentiels
                             ' Extraction de certains champs defin de voir s'il y'a un title
                             'Si le titre actuel est un titre et le titre precedent est valide , if (title valide true)
                             'Sinon si le titre actuel est une localisation else if (title valide true
                             'Sinon if (titre valide true && localisation)
-                            If Regex_Import.RegexTestTitre.IsMatch(paragtext) AndAlso previoustTitre <> titre Then
+                            If Regex_Import.RegexTestTitre.IsMatch(paragtext) AndAlso previousTitre <> titre Then
 
                                 titre = Regex.Replace(titre, "\s", "")
 
                                 ' Test si traitement ok , if (titre valide true && localisation false)
                                 ' Modification de Titre Precedent par titre actuel 
-                                ' Modification également de previoustTitreIncorrect par titre Incorrect 
+                                ' Modification également de previousTitreIncorrecte par titre Incorrect 
                                 ' Modifier la liste de paragraphe & ercurs courante et actuelle 
                                 ' Modifier le flag d'erreur 
                                 ' Si  titre non valide et titreIncorrect valide error else continuer 
@@ -891,12 +891,12 @@ Public Class Class_Document
                                 'On joue la sequence suivante des actions 
                                 ' si valide 
                                 'Traiter la liste des erreur avant de commencer la traitement du paragrpahe 
-                                If IsParagraphValid(previoustTitre, titre) Then
+                                If IsParagraphValid(previousTitre, titre) Then
 
-                                    previoustTitre = titre
+                                    previousTitre = titre
                                     ParagraphDepart.Type = Class_Paragraphe.TypePossibleParagraphe.Titre
                                     TitreParentetabl = True
-                                    previoustTitreIncorrecte = Nothing
+                                    previousTitreIncorrecte = Nothing
                                 Else
 
 
@@ -905,8 +905,8 @@ Public Class Class_Document
                                     'Si le type d'erreur est le même que celui du titre precedent 
 
                                     ' Tester s'il entre dans le cas  un autre plus type un type petit length title - 1 , let suffix = regex savoir le suffix , indix suff 
-                                    If IsParagraphNotFound(previoustTitre, titre) _
-                                   OrElse (previoustTitreIncorrecte <> Nothing AndAlso IsParagraphValid(previoustTitreIncorrecte, titre)) Then
+                                    If IsParagraphNotFound(previousTitre, titre) _
+                                   OrElse (previousTitreIncorrecte <> Nothing AndAlso IsParagraphValid(previousTitreIncorrecte, titre)) Then
 
                                         ' if droite else if gauche 
 
@@ -953,7 +953,7 @@ Public Class Class_Document
 
                                         ' Traitement de l'erreur 
                                         ' Mise à jour liste erreurs 
-                                        previoustTitreIncorrecte = titre
+                                        previousTitreIncorrecte = titre
 
                                     Else
                                         ' Cas le où le paragraphe ne cadre pas avec son niveau dans l'arborescence
@@ -996,7 +996,7 @@ Public Class Class_Document
                                 End If
                                 localisation = False
 
-                            ElseIf Regex_Import.RegexTitreLocalisation.IsMatch(paragtext) AndAlso previoustTitre <> titre Then
+                            ElseIf Regex_Import.RegexTitreLocalisation.IsMatch(paragtext) AndAlso previousTitre <> titre Then
 
                                 If localisation = True Then
                                     ParagraphDepart.Type = Class_Paragraphe.TypePossibleParagraphe.Descriptif
@@ -1005,7 +1005,7 @@ Public Class Class_Document
                                 End If
                                 localisation = True
 
-                            ElseIf previoustTitre = titre Then
+                            ElseIf previousTitre = titre Then
 
 
                                 ' Donc c'est un titre correcte 0000 - 0000
@@ -1027,7 +1027,7 @@ Public Class Class_Document
                             End If
                         Else
                             ' Initialistino du premier title valide = un title constitué seuelement pas des chiffres
-                            previoustTitre = titre
+                            previousTitre = titre
                             ' With no reference yet, the paragraph becomes the reference title
                             ' without a check, and its Type and Erreur are left as they were. If
                             ' it is not a title, titre is empty and the next paragraph is tried
@@ -1039,7 +1039,7 @@ Public Class Class_Document
                     End If
 
 
-                ElseIf FlagIdentical = True Then
+                ElseIf FlagIgnorer = True Then
 
                     ' Désactiver tout les flag 
                     ' Supps erreur de la liste 
@@ -1147,7 +1147,7 @@ Public Class Class_Document
         Dim Suffixe_Precedent As String = Class_Regex.Regex_Recuperer_Fin_Titre.Match(TitrePrecedent).ToString()
         Dim Suffixe_Actuel As String = Class_Regex.Regex_Recuperer_Fin_Titre.Match(TitreActuel).ToString()
 
-        Dim Regerx_Test_Suffixe As New Regex("[A-Za-z]+")
+        Dim Regex_Test_Suffixe As New Regex("[A-Za-z]+")
 
         ' Stockerles chiffre
 
@@ -1155,9 +1155,9 @@ Public Class Class_Document
         Dim Chiffre_TitreActuel As Integer = -1
 
         ' Determiner la profondeur de chaque title car cela est un pré-requis pour estimer une marge d'erreur
-        Dim prefondeur_TitreactPrecedent As Integer = TitrePrecedent.Count(Function(x) x = ".")
+        Dim profondeur_TitrePrecedent As Integer = TitrePrecedent.Count(Function(x) x = ".")
         ' Depth is the number of dots: "2.3.4" has depth 2.
-        Dim profondeur_TitreactAct As Integer = TitreActuel.Count(Function(x) x = ".")
+        Dim profondeur_TitreActuel As Integer = TitreActuel.Count(Function(x) x = ".")
 
         ' determiner Prefixe Titre Precedent 
         Dim TitrePrecedent_prefixe As String = ""
@@ -1183,7 +1183,7 @@ Public Class Class_Document
 
         Try
             ' Extraire la profondeur du titre Prec 
-            If profondeur_TitreactAct = prefondeur_TitreactPrecedent Then
+            If profondeur_TitreActuel = profondeur_TitrePrecedent Then
 
                 ' Recuperer le chiffre apres le dernier point du titre prec
                 If Suffixe_Precedent <> Nothing Then
@@ -1226,13 +1226,13 @@ Public Class Class_Document
 
                 ' Si le titre precedent n'as pas de suffixe alors on recurpe tout les chiffres messages Atantion avec le suffixe correspondent 0000.00.04 => 0000.00 fin suffixe cc ht
                 'Si le title actuel n'as aucun suffixe pressonu. Not Test ..suffixe act =  0000 .00 wilh suffixes vrai 
-                If Regerx_Test_Suffixe.IsMatch(Suffixe_Actuel) Then
+                If Regex_Test_Suffixe.IsMatch(Suffixe_Actuel) Then
                     ' ecrtie tout ds la liste principale 
                     ' tester juste si suffixeI est consistan  
-                    If Regerx_Test_Suffixe.IsMatch(Suffixe_Precedent) Then
+                    If Regex_Test_Suffixe.IsMatch(Suffixe_Precedent) Then
 
                         ' Si le suffixe predecent et act all whihte list
-                        If PassageSuffixeValide(Regerx_Test_Suffixe.Match(Suffixe_Precedent).ToString(), Regerx_Test_Suffixe.Match(Suffixe_Actuel).ToString()) Then
+                        If PassageSuffixeValide(Regex_Test_Suffixe.Match(Suffixe_Precedent).ToString(), Regex_Test_Suffixe.Match(Suffixe_Actuel).ToString()) Then
                             ' Both final parts carry letters: it is accepted when the current
                             ' letters come later in ListSuffixes. Otherwise the sibling test below
                             ' may still accept it.
@@ -1264,8 +1264,8 @@ Public Class Class_Document
         End Try
 
         Suffixe_Precedent = Nothing
-        profondeur_TitreactAct = 0
-        prefondeur_TitreactPrecedent = 0
+        profondeur_TitreActuel = 0
+        profondeur_TitrePrecedent = 0
 
         ' Lancer traitement si title actuel - 1 = title prec 
         If ((TitreActuel_pref = TitrePrecedent_prefixe AndAlso Chiffre_TitreActuel <> -1 AndAlso Chiffre_TitrePrecedent <> -1 AndAlso Chiffre_TitrePrecedent = Chiffre_TitreActuel) OrElse (TitreActuel_pref = TitreActuel AndAlso TitrePrecedent_prefixe = TitrePrecedent AndAlso Chiffre_TitreActuel <> -1 AndAlso Chiffre_TitrePrecedent <> -1 AndAlso (Chiffre_TitrePrecedent = Chiffre_TitreActuel))) Then
@@ -1286,7 +1286,7 @@ Public Class Class_Document
         ' This walks up the ancestors of the previous title. Each pass drops one part and checks
         ' whether the current title is the next sibling of that ancestor. A previous title with no
         ' dot never enters the loop, so the result is False.
-        Dim titreactTemp As String = TitrePrecedent
+        Dim titrePrecedentTemp As String = TitrePrecedent
         Dim Terminer = False
 
 
@@ -1296,14 +1296,14 @@ Public Class Class_Document
         Try
             ' Consécutive hierarchical decrement
 
-            While titreactTemp.Contains(".") AndAlso Terminer = False
+            While titrePrecedentTemp.Contains(".") AndAlso Terminer = False
                 ' Each pass drops one part: "2.3.4" becomes "2.3", then "2".
-                titreactTemp = titreactTemp.Substring(0, titreactTemp.LastIndexOf("."))
+                titrePrecedentTemp = titrePrecedentTemp.Substring(0, titrePrecedentTemp.LastIndexOf("."))
 
-                If titreactTemp.Contains(".") Then
+                If titrePrecedentTemp.Contains(".") Then
 
 
-                    titreSuffFinal = titreactTemp.Substring(titreactTemp.LastIndexOf(".") + 1, titreactTemp.Length - titreactTemp.LastIndexOf(".") - 1)
+                    titreSuffFinal = titrePrecedentTemp.Substring(titrePrecedentTemp.LastIndexOf(".") + 1, titrePrecedentTemp.Length - titrePrecedentTemp.LastIndexOf(".") - 1)
 
                     Dim prefin As Integer = 0
 
@@ -1312,26 +1312,26 @@ Public Class Class_Document
                         Return False
                     Else
 
-                        If Regerx_Test_Suffixe.IsMatch(titreSuffFinal) AndAlso Regerx_Test_Suffixe.IsMatch(Suffixe_Actuel) Then
+                        If Regex_Test_Suffixe.IsMatch(titreSuffFinal) AndAlso Regex_Test_Suffixe.IsMatch(Suffixe_Actuel) Then
                             ' si le parent act = aux =  prec
                             If Class_Regex.Regex_Savoir_Chiffres_Debut.Match(titreSuffFinal).ToString = Class_Regex.Regex_Savoir_Chiffres_Debut.Match(Suffixe_Actuel).ToString Then
 
-                                Terminer = PassageSuffixeValide(Regerx_Test_Suffixe.Match(titreSuffFinal).ToString(), Regerx_Test_Suffixe.Match(Suffixe_Actuel).ToString())
+                                Terminer = PassageSuffixeValide(Regex_Test_Suffixe.Match(titreSuffFinal).ToString(), Regex_Test_Suffixe.Match(Suffixe_Actuel).ToString())
                             Else
-                                Terminer = (titreactTemp.Substring(0, titreactTemp.LastIndexOf(".") + 1) & (prefin + 1).ToString() = TitreActuel.Substring(0, TitreActuel.LastIndexOf(".")) & Class_Regex.Regex_Savoir_Chiffres_Debut.Match(Suffixe_Actuel).ToString())
+                                Terminer = (titrePrecedentTemp.Substring(0, titrePrecedentTemp.LastIndexOf(".") + 1) & (prefin + 1).ToString() = TitreActuel.Substring(0, TitreActuel.LastIndexOf(".")) & Class_Regex.Regex_Savoir_Chiffres_Debut.Match(Suffixe_Actuel).ToString())
                             End If
 
-                        ElseIf Not Regerx_Test_Suffixe.IsMatch(titreSuffFinal) AndAlso Regerx_Test_Suffixe.IsMatch(Suffixe_Actuel) Then
+                        ElseIf Not Regex_Test_Suffixe.IsMatch(titreSuffFinal) AndAlso Regex_Test_Suffixe.IsMatch(Suffixe_Actuel) Then
 
                             ' With a lettered current part, either the same number as the ancestor
                             ' part or the next number is accepted.
-                            Terminer = (titreactTemp.Substring(0, titreactTemp.LastIndexOf(".") + 1) & (prefin + 1).ToString() = TitreActuel.Substring(0, TitreActuel.LastIndexOf(".")) & Class_Regex.Regex_Savoir_Chiffres_Debut.Match(Suffixe_Actuel).ToString()) OrElse (titreactTemp.Substring(0, titreactTemp.LastIndexOf(".") + 1) & (prefin).ToString() = TitreActuel.Substring(0, TitreActuel.LastIndexOf(".")) & Class_Regex.Regex_Savoir_Chiffres_Debut.Match(Suffixe_Actuel).ToString())
+                            Terminer = (titrePrecedentTemp.Substring(0, titrePrecedentTemp.LastIndexOf(".") + 1) & (prefin + 1).ToString() = TitreActuel.Substring(0, TitreActuel.LastIndexOf(".")) & Class_Regex.Regex_Savoir_Chiffres_Debut.Match(Suffixe_Actuel).ToString()) OrElse (titrePrecedentTemp.Substring(0, titrePrecedentTemp.LastIndexOf(".") + 1) & (prefin).ToString() = TitreActuel.Substring(0, TitreActuel.LastIndexOf(".")) & Class_Regex.Regex_Savoir_Chiffres_Debut.Match(Suffixe_Actuel).ToString())
 
                         Else
                             ' Example: with previous "2.3.4" and current "2.4", the ancestor is
                             ' "2.3" with last part 3, and "2." & 4 gives "2.4", so the result is
                             ' True.
-                            Terminer = (titreactTemp.Substring(0, titreactTemp.LastIndexOf(".") + 1) & (prefin + 1).ToString() = TitreActuel)
+                            Terminer = (titrePrecedentTemp.Substring(0, titrePrecedentTemp.LastIndexOf(".") + 1) & (prefin + 1).ToString() = TitreActuel)
                         End If
                     End If
                 Else
@@ -1341,20 +1341,20 @@ Public Class Class_Document
                     Else
                         Dim suffpre As Integer = 0
 
-                        If Not Integer.TryParse(Class_Regex.Regex_Savoir_Chiffres_Debut.Match(titreactTemp).ToString, suffpre) Then
+                        If Not Integer.TryParse(Class_Regex.Regex_Savoir_Chiffres_Debut.Match(titrePrecedentTemp).ToString, suffpre) Then
                             Return False
                         Else
 
 
-                            If Regerx_Test_Suffixe.IsMatch(titreactTemp) AndAlso Regerx_Test_Suffixe.IsMatch(TitreActuel) Then
+                            If Regex_Test_Suffixe.IsMatch(titrePrecedentTemp) AndAlso Regex_Test_Suffixe.IsMatch(TitreActuel) Then
 
-                                If Class_Regex.Regex_Savoir_Chiffres_Debut.Match(titreactTemp).ToString = Class_Regex.Regex_Savoir_Chiffres_Debut.Match(Suffixe_Actuel).ToString Then
-                                    Terminer = PassageSuffixeValide(Regerx_Test_Suffixe.Match(titreactTemp).ToString, Regerx_Test_Suffixe.Match(TitreActuel).ToString)
+                                If Class_Regex.Regex_Savoir_Chiffres_Debut.Match(titrePrecedentTemp).ToString = Class_Regex.Regex_Savoir_Chiffres_Debut.Match(Suffixe_Actuel).ToString Then
+                                    Terminer = PassageSuffixeValide(Regex_Test_Suffixe.Match(titrePrecedentTemp).ToString, Regex_Test_Suffixe.Match(TitreActuel).ToString)
                                 Else
                                     Terminer = ((suffpre + 1).ToString() = Class_Regex.Regex_Savoir_Chiffres_Debut.Match(TitreActuel).ToString)
                                 End If
 
-                            ElseIf Not Regerx_Test_Suffixe.IsMatch(titreactTemp) AndAlso Regerx_Test_Suffixe.IsMatch(TitreActuel) Then
+                            ElseIf Not Regex_Test_Suffixe.IsMatch(titrePrecedentTemp) AndAlso Regex_Test_Suffixe.IsMatch(TitreActuel) Then
                                 Terminer = ((suffpre + 1).ToString() = Class_Regex.Regex_Savoir_Chiffres_Debut.Match(TitreActuel).ToString) OrElse (suffpre).ToString() = Class_Regex.Regex_Savoir_Chiffres_Debut.Match(TitreActuel).ToString
                             Else
                                 ' Example: with previous "2.3.4" and current "3", the first pass
@@ -1378,7 +1378,7 @@ Public Class Class_Document
 
         ' Reetre Titre, vider resources nécessaires 
         Suffixe_Actuel = Nothing
-        titreactTemp = Nothing
+        titrePrecedentTemp = Nothing
         titreSuffFinal = Nothing
 
         Suffixe_Actuel = Nothing
@@ -1477,9 +1477,9 @@ Public Class Class_Document
                     ' A shallower current title is compared with the ancestor of the previous
                     ' title at the same depth. The loop runs once per level of difference, so
                     ' "2.3.4" compared with "2.6" becomes "2.3".
-                    Dim nmb_De_Points_5 As Integer = nombre_De_Points_Titre_Precedent - nombre_De_Points_Titre_Actuel - 1
+                    Dim dernier_Point_A_Retirer As Integer = nombre_De_Points_Titre_Precedent - nombre_De_Points_Titre_Actuel - 1
 
-                    For k As Integer = 0 To nmb_De_Points_5
+                    For k As Integer = 0 To dernier_Point_A_Retirer
                         TitrePrecedent = TitrePrecedent.Substring(0, TitrePrecedent.LastIndexOf("."))
 
                     Next
@@ -1543,7 +1543,7 @@ Public Class Class_Document
                 i.Dispose()
             Next
 
-            For Each j As Class_Paragraphe In m_ListParagrpahe
+            For Each j As Class_Paragraphe In m_ListParagraphe
 
                 j.Dispose()
 

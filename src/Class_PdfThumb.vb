@@ -10,7 +10,7 @@ Public Class Class_PdfThumb
     Private m_thumbnail As Image
 #End Region
 
-#Region "Prtoprietes"
+#Region "Proprietes"
     Public Property PageNumber As Integer
         Get
             Return Me.m_nupage

@@ -27,7 +27,7 @@ Public Class Class_Regex
     Dim m_tout_recuperer As Regex
     Dim m_param As Class_Parametres_import
 
-    Dim m_ensenble_pret_regex_separateurs As String
+    Dim m_ensemble_pret_regex_separateurs As String
     Dim m_ensemble_suffixe_regex As String
 #End Region
 
@@ -57,10 +57,10 @@ Public Class Class_Regex
 
     Public Property EnsembleSeparateurs As String
         Get
-            Return Me.m_ensenble_pret_regex_separateurs
+            Return Me.m_ensemble_pret_regex_separateurs
         End Get
         Set(value As String)
-            Me.m_ensenble_pret_regex_separateurs = value
+            Me.m_ensemble_pret_regex_separateurs = value
         End Set
     End Property
 
@@ -232,20 +232,20 @@ Public Class Class_Regex
     Private Sub SetLecteurPrefixe()
         If Me.Parametres.ListSeparateur.Count > 0 Then
             If Me.Parametres.Lire_Prefixes AndAlso Parametres.ListPrefixes.Count > 0 Then
-                Dim Regex_Saveur_prefixe As String
-                Regex_Saveur_prefixe = "(?<=^\s*)("
+                Dim Regex_Savoir_prefixe As String
+                Regex_Savoir_prefixe = "(?<=^\s*)("
                 For Indexlist As Integer = 0 To Parametres.ListPrefixes.Count - 2 Step 1
-                    Regex_Saveur_prefixe = Regex_Saveur_prefixe + ConvertirStringRegex(Parametres.ListPrefixes.Item(Indexlist)) + "|"
+                    Regex_Savoir_prefixe = Regex_Savoir_prefixe + ConvertirStringRegex(Parametres.ListPrefixes.Item(Indexlist)) + "|"
                 Next
-                Regex_Saveur_prefixe = Regex_Saveur_prefixe & ConvertirStringRegex(Parametres.ListPrefixes.Last) & ")(?=\s*\d+(\s*(("
+                Regex_Savoir_prefixe = Regex_Savoir_prefixe & ConvertirStringRegex(Parametres.ListPrefixes.Last) & ")(?=\s*\d+(\s*(("
                 For Indexlist As Integer = 0 To Parametres.ListSeparateur.Count - 2 Step 1
-                    Regex_Saveur_prefixe = Regex_Saveur_prefixe & "\" & Parametres.ListSeparateur.Item(Indexlist) & "|"
+                    Regex_Savoir_prefixe = Regex_Savoir_prefixe & "\" & Parametres.ListSeparateur.Item(Indexlist) & "|"
                 Next
-                Regex_Saveur_prefixe = Regex_Saveur_prefixe & "\" & Parametres.ListSeparateur.Last & ")\s*)?\d+)*)"
+                Regex_Savoir_prefixe = Regex_Savoir_prefixe & "\" & Parametres.ListSeparateur.Last & ")\s*)?\d+)*)"
                 If Parametres.Lire_casse Then
-                    RegexSavoirPresencePrefixe = New Regex(Regex_Saveur_prefixe, RegexOptions.IgnoreCase)
+                    RegexSavoirPresencePrefixe = New Regex(Regex_Savoir_prefixe, RegexOptions.IgnoreCase)
                 Else
-                    RegexSavoirPresencePrefixe = New Regex(Regex_Saveur_prefixe)
+                    RegexSavoirPresencePrefixe = New Regex(Regex_Savoir_prefixe)
                 End If
             Else
                 RegexSavoirPresencePrefixe = Nothing
@@ -261,13 +261,13 @@ Public Class Class_Regex
     ''' False or no suffix is set.
     ''' </summary>
     Private Sub SetEnsembleSetRegex()
-        Me.m_ensenble_pret_regex_separateurs = ""
+        Me.m_ensemble_pret_regex_separateurs = ""
         For i As Integer = 0 To Me.Parametres.ListSeparateur.Count - 2
-            Me.m_ensenble_pret_regex_separateurs += "\" & Me.Parametres.ListSeparateur.Item(i) & "|"
+            Me.m_ensemble_pret_regex_separateurs += "\" & Me.Parametres.ListSeparateur.Item(i) & "|"
         Next
         ' Last throws InvalidOperationException on an empty list, so the constructor fails without
         ' at least one separator.
-        Me.m_ensenble_pret_regex_separateurs += "\" & Me.Parametres.ListSeparateur.Last
+        Me.m_ensemble_pret_regex_separateurs += "\" & Me.Parametres.ListSeparateur.Last
         Me.m_ensemble_suffixe_regex = ""
         If Parametres.Lire_Suffixes AndAlso Parametres.ListSuffixes.Count > 0 Then
             For i As Integer = 0 To Parametres.ListSuffixes.Count - 2 Step 1
@@ -298,7 +298,7 @@ Public Class Class_Regex
             Me.m_savoir_si_prefixe = Nothing
             Me.m_tout_recuperer = Nothing
             Me.m_param.Dispose()
-            Me.m_ensenble_pret_regex_separateurs = Nothing
+            Me.m_ensemble_pret_regex_separateurs = Nothing
             Me.m_ensemble_suffixe_regex = Nothing
         End If
         Me.disposedValue = True

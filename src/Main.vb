@@ -148,7 +148,7 @@ Module Main
                                 frm_Chargement.Refresh()
                                 ' This runs before the style reset below, while the original
                                 ' styles and numbering are still in the document.
-                                Class_Document.SupprimerTitreEtRempalcer(frm_Chargement.c_ProgressBarControl1, Rich.Document, New DevExpress.XtraRichEdit.API.Native.Implementation.TextFragmentOptions With {.PreserveOriginalNumbering = True})
+                                Class_Document.SupprimerTitreEtRemplacer(frm_Chargement.c_ProgressBarControl1, Rich.Document, New DevExpress.XtraRichEdit.API.Native.Implementation.TextFragmentOptions With {.PreserveOriginalNumbering = True})
                             End Using
 
 
@@ -215,7 +215,7 @@ Module Main
 
                     Using Rich As New RichEditControl
                         Rich.LoadDocument(Application.StartupPath & "\FichierWordSansSection.docx", DocumentFormat.OpenXml)
-                        Class_Document.SupprimerTitreEtRempalcer(frm_Chargement.c_ProgressBarControl1, Rich.Document, New DevExpress.XtraRichEdit.API.Native.Implementation.TextFragmentOptions With {.PreserveOriginalNumbering = True})
+                        Class_Document.SupprimerTitreEtRemplacer(frm_Chargement.c_ProgressBarControl1, Rich.Document, New DevExpress.XtraRichEdit.API.Native.Implementation.TextFragmentOptions With {.PreserveOriginalNumbering = True})
                         Rich.SaveDocument(Application.StartupPath & "\FichierWordSansSection.docx", DocumentFormat.OpenXml)
                     End Using
 
@@ -275,7 +275,7 @@ Module Main
                 End Using
 
                 If frm_CorrecteurDocxEtRtf.ShowDialog() = DialogResult.OK Then
-                    BindingSource_tableau = frm_CorrecteurDocxEtRtf.GetLiseTitres
+                    BindingSource_tableau = frm_CorrecteurDocxEtRtf.GetListeTitres
                 Else
                     End
                 End If

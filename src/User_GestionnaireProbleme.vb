@@ -506,7 +506,7 @@ Public Class User_GestionnaireProbleme
         Dim position_debut_paragraphe As Integer = 0
         Dim position_fin_paragraphe As Integer = 0
         Dim Localisation As Boolean = False
-        Dim promiere_titre_trouver As Boolean = False
+        Dim premier_titre_trouver As Boolean = False
 
         ' Every bookmark is removed first. The loop always takes item 0, so it works while Count
         ' shrinks.
@@ -525,7 +525,7 @@ Public Class User_GestionnaireProbleme
 
         c_ProgressBar.Show()
         c_ProgressBar.Refresh()
-        Dim FirstSrchAvaibleDone As Boolean = True
+        Dim PremierTitreNonTraite As Boolean = True
 
         Try
             For Each param_paragraphe As Class_Paragraphe In Me.DocumentAtraitter.ListParagraphe
@@ -543,10 +543,10 @@ Public Class User_GestionnaireProbleme
                     ' VB treats Nothing as an empty string in this comparison, so an empty match
                     ' does not count as a title.
                     If Match_Titre.ToString <> Nothing Then
-                        promiere_titre_trouver = True
+                        premier_titre_trouver = True
                     End If
                 End If
-                If promiere_titre_trouver Then
+                If premier_titre_trouver Then
 
                     If type_text_courant = Class_Paragraphe.TypePossibleParagraphe.Titre Then
                         If param_paragraphe.Type = Class_Paragraphe.TypePossibleParagraphe.Titre OrElse param_paragraphe.Type = Class_Paragraphe.TypePossibleParagraphe.TitreCorrige Then
@@ -554,20 +554,20 @@ Public Class User_GestionnaireProbleme
 
                             ' Only for the first title: placeholder articles are added for each
                             ' prefix of its number, each marked Mise_A_Jour.
-                            If FirstSrchAvaibleDone Then
+                            If PremierTitreNonTraite Then
 
                                 Dim match As Match = Me.DocumentAtraitter.Regex_Import.RegexTestTitre.Match(Me.DocumentAtraitter.DocumentRichEdit.GetText(param_paragraphe.ParagrapheRange, Me.DocumentAtraitter.OptionText))
 
-                                Dim ss As String = Nothing
+                                Dim Debut_Titre As String = Nothing
                                 ' For each separator character in the match, the text before it
                                 ' becomes a placeholder title. If '.' is in EnsembleSeparateurs,
                                 ' "2.1.3" gives "2Insérez un titre" and then "2.1Insérez un
                                 ' titre". A match with no separator adds none.
                                 For Each c As Char In match.ToString
                                     If Not Me.DocumentAtraitter.Regex_Import.EnsembleSeparateurs.Contains(c) Then
-                                        ss += c
+                                        Debut_Titre += c
                                     Else
-                                        Dim TitreCorrige As String = ss + "Insérez un titre"
+                                        Dim TitreCorrige As String = Debut_Titre + "Insérez un titre"
                                         Dim SDescriptif As New Class_Article(TitreCorrige, DocumentAtraitter)
                                         Dim LstTemp As New List(Of Class_Article)()
                                         ' TrouverPere gets a List copy taken before the new
@@ -579,7 +579,7 @@ Public Class User_GestionnaireProbleme
                                         SDescriptif.Pere = Class_Article.TrouverPere(SDescriptif, LstTemp, Me.DocumentAtraitter.Regex_Import.Parametres.ListSeparateur)
                                         SDescriptif.Mise_A_Jour = True
                                         LstArticle.Add(SDescriptif)
-                                        ss += c
+                                        Debut_Titre += c
                                     End If
                                 Next
 
@@ -595,7 +595,7 @@ Public Class User_GestionnaireProbleme
                                 LstArticle.Add(ElementConcerner)
                                 ' Cleared after the first title so the placeholder step runs once
                                 ' per build.
-                                FirstSrchAvaibleDone = False
+                                PremierTitreNonTraite = False
                             Else
                                 Try
                                     Dim SElement As New Class_Article(Me.Correcteur.RichEditControl1.Document.GetText(param_paragraphe.ParagrapheRange, Me.DocumentAtraitter.OptionText), DocumentAtraitter)
@@ -624,16 +624,16 @@ Public Class User_GestionnaireProbleme
                         Else
                             ' An image counts only when its whole range lies inside the paragraph
                             ' range.
-                            Dim IImage As Boolean = False
+                            Dim ContientImage As Boolean = False
                             For Each image As DocumentImage In DocumentAtraitter.DocumentRichEdit.Images
                                 If image.Range.Start >= param_paragraphe.ParagrapheRange.Start AndAlso image.Range.End <= param_paragraphe.ParagrapheRange.End Then
-                                    IImage = True
+                                    ContientImage = True
                                 End If
                             Next
                             ' A Descriptif or Ignorer paragraph opens a description only if it has
                             ' text or holds an image, so empty paragraphs right after a title are
                             ' left out. Any other type leaves the state unchanged.
-                            If (param_paragraphe.Type = Class_Paragraphe.TypePossibleParagraphe.Descriptif OrElse param_paragraphe.Type = Class_Paragraphe.TypePossibleParagraphe.Ignorer) AndAlso (param_paragraphe.TextNonRtf <> "" OrElse IImage) Then
+                            If (param_paragraphe.Type = Class_Paragraphe.TypePossibleParagraphe.Descriptif OrElse param_paragraphe.Type = Class_Paragraphe.TypePossibleParagraphe.Ignorer) AndAlso (param_paragraphe.TextNonRtf <> "" OrElse ContientImage) Then
                                 position_debut_paragraphe = param_paragraphe.ParagrapheRange.Start.ToInt
                                 type_text_courant = Class_Paragraphe.TypePossibleParagraphe.Descriptif
                             End If
@@ -733,8 +733,8 @@ Public Class User_GestionnaireProbleme
         Cursor.Current = Cursors.WaitCursor
         Try
             'Retirer les couleurs
-            For Each e4 As Class_Erreur In DocumentAtraitter.List
-                Dim Characteristique As CharacterProperties = DocumentAtraitter.DocumentRichEdit.BeginUpdateCharacters(e4.ParagrapheRange)
+            For Each erreur As Class_Erreur In DocumentAtraitter.List
+                Dim Characteristique As CharacterProperties = DocumentAtraitter.DocumentRichEdit.BeginUpdateCharacters(erreur.ParagrapheRange)
                 Characteristique.BackColor = System.Drawing.Color.Transparent
                 DocumentAtraitter.DocumentRichEdit.EndUpdateCharacters(Characteristique)
             Next

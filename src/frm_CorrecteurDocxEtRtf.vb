@@ -80,7 +80,7 @@ Public Class frm_CorrecteurDocxEtRtf
         ListeTitres = list
     End Sub
 
-    Public Function GetLiseTitres() As Object
+    Public Function GetListeTitres() As Object
         Return ListeTitres
     End Function
 #End Region
@@ -163,19 +163,19 @@ Public Class frm_CorrecteurDocxEtRtf
                 If corpus.Type = Class_Paragraphe.TypePossibleParagraphe.Titre _
                     OrElse corpus.Type = Class_Paragraphe.TypePossibleParagraphe.TitreAncrer _
                     OrElse corpus.Type = Class_Paragraphe.TypePossibleParagraphe.TitreCorrige Then
-                    Dim Bestpoke_temp As String = ""
+                    Dim Debut_EnTete As String = ""
                     newCorpus.DefinirTitre(doc.Regex_Import.RegexTestTitre, doc.Regex_Import.RegexRecupererToutTitre, doc.Regex_Import.EnsembleSeparateurs, corpus.TextNonRtf)
                     newCorpus.Paragraph = corpus
                     For Each car As Char In newCorpus.EnTete
                         If Not doc.Regex_Import.EnsembleSeparateurs.Contains(car) Then
-                            Bestpoke_temp += car
+                            Debut_EnTete += car
                         Else
                             Dim titre_ajouter_sur_le_chemin As New Class_Corpus(index)
-                            titre_ajouter_sur_le_chemin.DefinirTitre(doc.Regex_Import.RegexTestTitre, doc.Regex_Import.RegexRecupererToutTitre, doc.Regex_Import.EnsembleSeparateurs, Bestpoke_temp + "Insérez un titre")
+                            titre_ajouter_sur_le_chemin.DefinirTitre(doc.Regex_Import.RegexTestTitre, doc.Regex_Import.RegexRecupererToutTitre, doc.Regex_Import.EnsembleSeparateurs, Debut_EnTete + "Insérez un titre")
                             titre_ajouter_sur_le_chemin.Paragraph = corpus
                             index += 1
                             Vect_Corpus_en_cours.Add(titre_ajouter_sur_le_chemin)
-                            Bestpoke_temp += car
+                            Debut_EnTete += car
                         End If
                     Next
                     newCorpus.ID = index
@@ -339,7 +339,7 @@ Public Class frm_CorrecteurDocxEtRtf
 
 #End Region
 
-    Private Sub BarButtonItem1_ItemClick(sender As Object, e As ItemClickEventArgs) Handles trouver_erreur.ItemClick
+    Private Sub Trouver_erreur_ItemClick(sender As Object, e As ItemClickEventArgs) Handles trouver_erreur.ItemClick
         Cursor.Current = Cursors.WaitCursor
         Dim corp As Class_Corpus = TreeList2.GetFocusedRow()
         Dim i As Integer = 0

@@ -21,7 +21,7 @@ Public Class frm_Options
     ''' <summary>
     ''' The dialog is kept above other windows each time it is activated.
     ''' </summary>
-    Private Sub Frm_panel_list_Activated(sender As Object, e As EventArgs) Handles Me.Activated
+    Private Sub Frm_Options_Activated(sender As Object, e As EventArgs) Handles Me.Activated
         Me.TopMost = True
     End Sub
 

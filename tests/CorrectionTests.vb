@@ -106,7 +106,7 @@ Public Class CorrectionTests
                                       If Not frm.IsDisposed Then frm.Close()
                                   End Sub
             resultat = frm.ShowDialog()
-            titres = frm.GetLiseTitres()
+            titres = frm.GetListeTitres()
             frm.Dispose()
         End Using
         If erreur IsNot Nothing Then Throw New Exception(erreur.Message, erreur)
@@ -285,14 +285,14 @@ Public Class CorrectionTests
         Assert.Equal({"1|Insérez un titre", "1.1| Terrassement", "1.2| Fouilles", "2| Maçonnerie"}, titres.Select(Function(a) a.EnTete & "|" & a.Corps).ToArray())
         Assert.True(titres(0).Mise_A_Jour)
         Assert.Equal({titres(0).ID, titres(0).ID, titres(0).Pere}, {titres(1).Pere, titres(2).Pere, titres(3).Pere})
-        Assert.StartsWith("{\rtf1", titres(1).Description.Desciption)
-        Assert.Contains("Travaux de terrassement.", titres(1).Description.Desciption)
-        Assert.DoesNotContain("timent A", titres(1).Description.Desciption)
+        Assert.StartsWith("{\rtf1", titres(1).Description.Description)
+        Assert.Contains("Travaux de terrassement.", titres(1).Description.Description)
+        Assert.DoesNotContain("timent A", titres(1).Description.Description)
         Assert.Contains("B\'e2timent A", titres(1).Localisation.Localisation)
         Assert.DoesNotContain("LOCALISATION", titres(1).Localisation.Localisation)
-        Assert.Contains("1.4 Remblais", titres(2).Description.Desciption)
-        Assert.Contains("Remblais compact\'e9s.", titres(2).Description.Desciption)
-        Assert.Contains("2.2 Enduits", titres(3).Description.Desciption)
+        Assert.Contains("1.4 Remblais", titres(2).Description.Description)
+        Assert.Contains("Remblais compact\'e9s.", titres(2).Description.Description)
+        Assert.Contains("2.2 Enduits", titres(3).Description.Description)
     End Sub
 
     <Fact>
@@ -311,6 +311,6 @@ Public Class CorrectionTests
         Assert.Equal({5, 0, 0, 0}, titres.Select(Function(a) a.Id_Prefixe).ToArray())
         Assert.Equal({0, 0, 2, 0}, titres.Select(Function(a) a.Id_Suffixe).ToArray())
         Assert.Equal({titres(0).ID, titres(0).ID, titres(0).ID}, titres.Skip(1).Select(Function(a) a.Pere).ToArray())
-        Assert.Contains("Longrines.", titres(2).Description.Desciption)
+        Assert.Contains("Longrines.", titres(2).Description.Description)
     End Sub
 End Class

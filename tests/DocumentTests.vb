@@ -167,7 +167,7 @@ Public Class DocumentTests
     ' Job 5 and the first step of job 7: list numbers as a word processor shows them (from the style or the
     ' paragraph, levels, formats, restarts) become plain text and the paragraphs leave their lists.
     <Fact>
-    Public Sub SupprimerTitreEtRempalcer_EcritLesNumerosEnTexte()
+    Public Sub SupprimerTitreEtRemplacer_EcritLesNumerosEnTexte()
         Dim num = Function(t As String, id As Integer, lvl As Integer) "<w:p><w:pPr><w:numPr><w:ilvl w:val=""" & lvl & """/><w:numId w:val=""" & id & """/></w:numPr></w:pPr><w:r><w:t>" & t & "</w:t></w:r></w:p>"
         Dim body = Para("A", "Heading1") & Para("B", "Heading2") & Para("C", "Heading3") & Para("D", "Heading2") & Para("E", "Heading1") & Para("F", "Heading2") &
             "<w:p><w:pPr><w:pStyle w:val=""Heading2""/><w:numPr><w:numId w:val=""0""/></w:numPr></w:pPr><w:r><w:t>sans</w:t></w:r></w:p>" &
@@ -175,7 +175,7 @@ Public Class DocumentTests
         Using rich As New RichEditControl
             rich.LoadDocument(CreerDocx(body))
             Assert.Equal(6, rich.Document.Paragraphs.Where(Function(p) p.ListIndex = 0).Count())
-            Class_Document.SupprimerTitreEtRempalcer(New DevExpress.XtraEditors.ProgressBarControl, rich.Document, New Opt With {.PreserveOriginalNumbering = True})
+            Class_Document.SupprimerTitreEtRemplacer(New DevExpress.XtraEditors.ProgressBarControl, rich.Document, New Opt With {.PreserveOriginalNumbering = True})
             Dim textes = rich.Document.Paragraphs.Select(Function(p) rich.Document.GetText(p.Range)).ToArray()
             Assert.Equal({"1", "1.1", "1.1.1", "1.2", "2", "2.1", "sans", "a)", "I.", "b)", "a)", "texte"}, textes.Select(Function(t) t.Split(vbTab(0))(0)).ToArray())
             Assert.Equal("2.1" & vbTab & "F", textes(5))
@@ -331,7 +331,7 @@ Public Class DocumentTests
         Dim attendu = {"1.1Avant", "2Généralités", "Texte", "2.1Objet", "2.1.1Détail", "2.2Portée", "a)premier", "b)second", "I.sous", "3Grosoeuvre", "3.1Murs", "a)reprise"}
         Using rich As New RichEditControl
             rich.LoadDocument(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "data", "NumerotationLibreOffice.docx"))
-            Class_Document.SupprimerTitreEtRempalcer(New DevExpress.XtraEditors.ProgressBarControl, rich.Document, New Opt With {.PreserveOriginalNumbering = True})
+            Class_Document.SupprimerTitreEtRemplacer(New DevExpress.XtraEditors.ProgressBarControl, rich.Document, New Opt With {.PreserveOriginalNumbering = True})
             Assert.Equal(attendu, rich.Document.Paragraphs.Select(Function(p) rich.Document.GetText(p.Range).Replace(vbTab, "").Replace(" ", "")).ToArray())
         End Using
     End Sub
