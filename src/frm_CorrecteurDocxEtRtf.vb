@@ -498,9 +498,8 @@ Public Class frm_CorrecteurDocxEtRtf
     End Sub
 
     Private Sub TreeList2_RowCellClick(sender As Object, e As RowCellClickEventArgs) Handles TreeList2.RowCellClick
-        ' Visible index 1 is col_etat. Column moving is disabled in the designer, so the index
-        ' stays fixed.
-        If e.Column.VisibleIndex = 1 Then
+        ' Column moving is disabled in the designer, so col_etat keeps its visible index.
+        If e.Column.VisibleIndex = col_etat.VisibleIndex Then
             Cursor.Current = Cursors.WaitCursor
             Dim corp As Class_Corpus = TreeList2.GetFocusedRow()
             Dim i As Integer = 0
