@@ -14,7 +14,6 @@ Public Class Class_Corpus
     Private m_localisation As Boolean
     Private m_possede_ambiguite As Boolean
     Private m_paragraphe As Class_Paragraphe
-    Private m_btn As DevExpress.Xpf.Editors.ButtonEdit
 
 #End Region
 

@@ -530,11 +530,3 @@ Namespace DevExpress.XtraEditors.TableLayout
     End Class
 
 End Namespace
-
-Namespace DevExpress.Xpf.Editors
-
-    ''' <summary>Only the type of an unused field of Class_Corpus.</summary>
-    Public Class ButtonEdit
-    End Class
-
-End Namespace
