@@ -34,10 +34,10 @@ Public Class Class_Regex
 #Region "Constructeur"
     Public Sub New(ByVal Param As Class_Parametres_import)
         Me.m_param = Param
-        ' SetEnsembleSetRegex must run first because SetSeparateur splices EnsembleSeparateurs and
+        ' SetEnsemblesRegex must run first because SetSeparateur splices EnsembleSeparateurs and
         ' EnsembleSuffixes into its patterns. While they are still Nothing, concatenation would
         ' silently leave the separators out.
-        SetEnsembleSetRegex()
+        SetEnsemblesRegex()
         SetMotLocalisation()
         SetSeparateur()
         SetLecteurPrefixe()
@@ -260,7 +260,7 @@ Public Class Class_Regex
     ''' raw, so "bis" and "ter" give "bis|ter". The suffix set stays empty when Lire_Suffixes is
     ''' False or no suffix is set.
     ''' </summary>
-    Private Sub SetEnsembleSetRegex()
+    Private Sub SetEnsemblesRegex()
         Me.m_ensemble_pret_regex_separateurs = ""
         For i As Integer = 0 To Me.Parametres.ListSeparateur.Count - 2
             Me.m_ensemble_pret_regex_separateurs += "\" & Me.Parametres.ListSeparateur.Item(i) & "|"
