@@ -776,11 +776,11 @@ Public Class User_GestionnaireProbleme
             Correcteur.ActualiserHierarchie()
             c_ProgressBar.EditValue = 0
             ' A TopMost owner form keeps the message above other windows.
-            Dim box As Form = New Form() With {
+            Using box As New Form() With {
                 .TopMost = True
             }
-            MessageBox.Show(box, "Fin du mode de modifications et relecture effectuée", "Message", MessageBoxButtons.OK, MessageBoxIcon.Information)
-            box.Dispose()
+                MessageBox.Show(box, "Fin du mode de modifications et relecture effectuée", "Message", MessageBoxButtons.OK, MessageBoxIcon.Information)
+            End Using
             Correcteur.TreeList2.ExpandAll()
 
         Catch ex As Exception
